@@ -1,0 +1,117 @@
+using System;
+using System.Diagnostics;
+using System.ServiceProcess;
+using System.Threading;
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+using MilaRa;
+using CyteLix;
+
+
+namespace RenveLio
+{
+    public partial class BackupDataBase : System.ServiceProcess.ServiceBase
+    {
+        // 标识 Windows 服务的事件日志的源名称
+        private EventLog oEventLog = new EventLog();
+        private MilaRa.Handling poEx = new MilaRa.Handling("Tasks");
+        private TasksFun poTaskFun;
+        private int piSelectedTaskIndex = -1;
+
+        public BackupDataBase()
+        {
+            InitializeComponent();
+        }
+
+        /// <summary>
+        /// 当服务由 Service Control Manager (SCM) 或命令 net start <服务名>, 则启动服务
+        /// 未指定需处理的启动参数 args();
+        /// </summary>
+        protected override void OnStart(string[] args)
+        {
+            try
+            {
+                ////初始化 ServiceBase 事件日志。
+                oEventLog.Log = "Application";
+                oEventLog.Source = ServiceName;
+
+                //初始化任务;
+                poTaskFun = new TasksFun("", TasksFun.Qualanix_E_TaskType.Bak);
+                if (poTaskFun.IsRegistered)
+                {
+                    // The timer is enabled only when aTasks is an array, so CheckTasks never runs
+                    // without one.
+                    if (Information.IsArray(poTaskFun.aTasks))
+                    {
+                        TimerTasks.Interval = 1000;
+                        TimerTasks.Enabled = true;
+                    }
+                }
+                else
+                {
+                    poEx.SaveEvent("软件未注册，备份任务未执行。", "");
+                }
+
+            }
+            catch (Exception ex)
+            {
+                // Logged and swallowed, so OnStart returns normally and the service reports
+                // started.
+                poEx.Show(ex, System.Reflection.MethodInfo.GetCurrentMethod().Name, "启动服务时出错", "", false, true);
+            }
+        }
+
+        /// <summary>
+        /// 停止此服务则当 SCM 发送 ControlOptions.Stop 消息，或者当OnStop由非SCM
+        ///调用时停止服务
+        /// </summary>
+        protected override void OnStop()
+        {
+            ////停止计时器
+            TimerTasks.Enabled = false;
+        }
+
+        private void TimerTasks_Elapsed(object sender, System.Timers.ElapsedEventArgs e)
+        {
+            CheckTasks();
+        }
+
+        private void CheckTasks()
+        {
+            try
+            {
+                // An empty array gives -1 and the loop does not run.
+                int giMax = checked(poTaskFun.aTasks.Length - 1);
+                // Round-trips through a string so the fractional second is dropped and the
+                // comparison below works in whole seconds.
+                DateTime ldNow = Conversions.ToDate(DateAndTime.Now.ToString());
+                for (int i = 0; i <= giMax; i = checked(i + 1))
+                {
+                    if (Information.IsDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime))
+                    {
+                        // Starts a task only in the exact second of its next run time; a time
+                        // already passed never matches again.
+                        if (DateAndTime.DateDiff(DateInterval.Second, Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime), ldNow, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) == 0)
+                        {
+                            piSelectedTaskIndex = i;
+
+                            Thread oThread = new Thread(new ParameterizedThreadStart(ExecuteTask));
+                            // Passes the index as the thread argument since piSelectedTaskIndex
+                            // changes with each later match.
+                            oThread.Start(i);
+                        }
+                    }
+                }
+            }
+            catch (Exception ex)
+            {
+                poEx.Show(ex, System.Reflection.MethodInfo.GetCurrentMethod().Name, "检测任务是否已到运行时间时出错", "", false, true);
+            }
+        }
+
+        private void ExecuteTask(object oTaskIndex)
+        {
+            poTaskFun.ExecuteTask((int)oTaskIndex);
+        }
+    }
+}
