@@ -330,6 +330,8 @@ Friend Class Handling
 
             ' The link sign is applied last, so a "/" link sign produces forward slashes that are
             ' not collapsed again.
+            ' A path with no drive letter (Unix) keeps "/", since a leading "\\" would make it a network path.
+            If IO.Path.DirectorySeparatorChar = "/"c Then sLinkSign = "/"
             FmtPath = sPath.Replace("\", sLinkSign)
 
         Catch ex As Exception

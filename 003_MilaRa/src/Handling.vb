@@ -444,6 +444,8 @@ Public Class Handling
                 sPath = sPath.Replace("\\", "\")
             Loop
             ' Separators become sLinkSign only after collapsing, so passing "/" gives "C:/a/b/c".
+            ' A path with no drive letter (Unix) keeps "/", since a leading "\\" would make it a network path.
+            If IO.Path.DirectorySeparatorChar = "/"c Then sLinkSign = "/"
             sPath = sPath.Replace("\", sLinkSign)
             Return sPath
         Catch ex As Exception
