@@ -9,7 +9,7 @@ Imports Newtonsoft.Json.Linq
 Imports QualanixClass
 Imports PellaNor
 
-Module Mod_Tasks
+Public Module Mod_Tasks
     '该模块为计划任务函数模块
 
     Public psTitle As String = "Hctc计划任务" '标题字符

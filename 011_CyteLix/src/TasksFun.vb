@@ -133,6 +133,7 @@ Public Class TasksFun
             If Not String.IsNullOrEmpty(sCodeList) Then
                 sCodeList = sCodeList.Substring(0, sCodeList.Length - Qualanix_csValueSeparator.Length)
             Else
+                Erase aTasks '没有任务时清空任务列表
                 Return False
             End If
 
@@ -1671,7 +1672,8 @@ Public Class TasksFun
                 Next
             End If
 
-            Return ""
+            '周期内没有未到的时间时，取指定的其它执行时间(没有则为"")
+            Return sOtherTime
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod().Name, "计算任务的下次执行时间时出错", "", False, True)
 
