@@ -1354,6 +1354,8 @@ Public Class TasksFun
                     If (iExecuteStatus And Qualanix_E_ExecuteStatus.Stoped) Then
                         sOther = sOther & Qualanix_E_ExecuteStatus.Stoped & ". 任务已停止，无下次执行时间了。" & vbCrLf
                     End If
+                Else
+                    Exit Sub '执行结果不符合反馈条件时不发送
                 End If
                 If bCompleteShutdown Then
                     sOther = sOther & "99. 任务执行完后关机（默认60秒后将关闭计算机）。" & vbCrLf

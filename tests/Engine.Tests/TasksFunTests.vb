@@ -166,12 +166,26 @@ Public Class TasksFunTests
         Assert.Equal("aaa", File.ReadAllText(psDir & "copy/a.txt"))
         t.bfTask.sSrcPath = psDir & "missing"
         t.bfTask.iDataType = Qualanix_E_BackupFilesDataType.Folder
-        t.Feedback.iCondition = 2 ' feedback on a failed run
+        t.Feedback.iCondition = Qualanix_E_ExecuteStatus.Failed
         t.Feedback.bSendMessage = True
-        Using server As New LocalHttpServer
+        t.Feedback.bSendEmail = True
+        t.Feedback.sSmtpHost = "127.0.0.1"
+        t.Feedback.sToAddress = "ops@mail.example.com"
+        Using server As New LocalHttpServer, smtp As New LocalSmtpServer
+            t.Feedback.iSmtpPort = smtp.Port
+            t.Feedback.sSmtpAccount = "robot@mail.example.com"
             t.Feedback.sMsgSvrUrl = server.BaseUrl & "msg"
+            t.Feedback.sMsgRecCell = "cell=13800000000"
+            t.Feedback.sMsgMethod = "post"
             Run(t)
-            Assert.Contains("GET /msg", server.Requests.Single)
+            Assert.Equal("POST /msg cell=13800000000", server.Requests.Single)
+            Assert.Contains("RCPT TO:<ops@mail.example.com>", smtp.Sessions.Single)
+            ' a run that succeeds does not meet the condition "failed": nothing is sent
+            t.bfTask.sSrcPath = psDir & "src"
+            t.Feedback.sMsgMethod = "get"
+            Run(t)
+            Assert.Equal(1, server.Requests.Count)
+            Assert.Equal(1, smtp.Sessions.Count)
         End Using
     End Sub
 
