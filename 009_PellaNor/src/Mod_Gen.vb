@@ -28,6 +28,8 @@ Module Mod_Gen
         Try
             If sFile = "" Then Return False
             If File.Exists(sFile) = True Then Return True
+            ' A system without drive letters (Unix) roots local paths at "/".
+            If IO.Path.DirectorySeparatorChar = "/"c And sFile.StartsWith("/") Then Return True
             sDriver = sFile.Substring(0, 1).ToUpper
             If sDriver < "A" Or sDriver > "Z" Then Return False
             If sFile.IndexOf(":") = 1 And sFile.IndexOf("\") > 0 Then
@@ -419,8 +421,8 @@ Module Mod_Gen
             slgKey = "Qualanix.DBA"
 
             inputByteArray = Encoding.Default.GetBytes(sStr)
-            DES.Key = ASCIIEncoding.ASCII.GetBytes(slgKey)
-            DES.IV = ASCIIEncoding.ASCII.GetBytes(slgKey)
+            DES.Key = ASCIIEncoding.ASCII.GetBytes(slgKey.Substring(0, 8)) 'DES的密钥与向量均为8字节
+            DES.IV = ASCIIEncoding.ASCII.GetBytes(slgKey.Substring(0, 8)) 'DES的密钥与向量均为8字节
             memstream = New MemoryStream()
             cryptstream = New CryptoStream(memstream, DES.CreateEncryptor(), CryptoStreamMode.Write)
             cryptstream.Write(inputByteArray, 0, inputByteArray.Length)
@@ -466,8 +468,8 @@ Module Mod_Gen
                 iNum = Convert.ToInt32(sStr.Substring(lCount * 2, 2), 16)
                 inputByteArray(lCount) = CByte(iNum)
             Next
-            DES.Key = ASCIIEncoding.ASCII.GetBytes(slgKey)
-            DES.IV = ASCIIEncoding.ASCII.GetBytes(slgKey)
+            DES.Key = ASCIIEncoding.ASCII.GetBytes(slgKey.Substring(0, 8)) 'DES的密钥与向量均为8字节
+            DES.IV = ASCIIEncoding.ASCII.GetBytes(slgKey.Substring(0, 8)) 'DES的密钥与向量均为8字节
             memstream = New MemoryStream
             cryptstream = New CryptoStream(memstream, DES.CreateDecryptor(), CryptoStreamMode.Write)
             cryptstream.Write(inputByteArray, 0, inputByteArray.Length)

@@ -61,7 +61,7 @@ Partial Public Class MsSQL
     ''' calls. Only the one matching psDB_Driver is opened.
     ''' </summary>
     Public ConnectionSqlClient As New SqlConnection	'Create a connection to the database with SqlClient
-    Public ConnectionOleDb As New OleDbConnection	'Create a connection to the database with OleDb
+    Public ConnectionOleDb As OleDbConnection	'Create a connection to the database with OleDb (made when that driver opens: Mono has no OleDb)
     Public ConnectionOdbc As New OdbcConnection	'Create a connection to the database with Odbc
     Public AccessDBFile As String = ""
 #End Region
@@ -250,13 +250,14 @@ Partial Public Class MsSQL
                             Case Else
                                 ConnectionSqlClient.ConnectionString = sConnectionString
                                 ConnectionSqlClient.Open()
-                                If ConnectionOleDb.State <> ConnectionState.Open Then
+                                If ConnectionSqlClient.State <> ConnectionState.Open Then
                                     Application.DoEvents()
                                 End If
                                 ConnStatus = True
                         End Select
                     ' Access files are opened through the OleDb connection.
                     Case "OleDb".ToUpper, "Access".ToUpper
+                        If ConnectionOleDb Is Nothing Then ConnectionOleDb = New OleDbConnection
                         If ConnectionOleDb.State <> ConnectionState.Open Then
                             ConnectionOleDb.ConnectionString = sConnectionString
                             ConnectionOleDb.Open()
@@ -269,7 +270,7 @@ Partial Public Class MsSQL
                         If ConnectionOdbc.State <> ConnectionState.Open Then
                             ConnectionOdbc.ConnectionString = sConnectionString
                             ConnectionOdbc.Open()
-                            If ConnectionOleDb.State <> ConnectionState.Open Then
+                            If ConnectionOdbc.State <> ConnectionState.Open Then
                                 Application.DoEvents()
                             End If
                             ConnStatus = True
@@ -304,10 +305,10 @@ Partial Public Class MsSQL
                     End Try
                 Case "OleDb".ToUpper, "Access".ToUpper
                     Try
-                        If ConnectionOleDb.State <> ConnectionState.Closed Then
+                        If ConnectionOleDb?.State <> ConnectionState.Closed Then
                             ConnectionOleDb.Close()
                         End If
-                        If ConnectionOleDb.State <> ConnectionState.Closed Then
+                        If ConnectionOleDb?.State <> ConnectionState.Closed Then
                             Application.DoEvents()
                         End If
                         Exit Sub
@@ -340,10 +341,10 @@ Partial Public Class MsSQL
                         poEx.Show(oExp, "CloseDB:SqlClient", "关闭数据库连接失败.", "", bShowException, True)
                     End Try
                     Try
-                        If ConnectionOleDb.State <> ConnectionState.Closed Then
+                        If ConnectionOleDb?.State <> ConnectionState.Closed Then
                             ConnectionOleDb.Close()
                         End If
-                        If ConnectionOleDb.State <> ConnectionState.Closed Then
+                        If ConnectionOleDb?.State <> ConnectionState.Closed Then
                             Application.DoEvents()
                         End If
                     Catch oExp As Exception
@@ -643,7 +644,7 @@ Partial Public Class MsSQL
             End Select
             oCmd.Dispose()
         Catch oExp As Exception
-            poEx.Show(oExp, "CreateDataAdapter:SqlClient", "创建数据适配器时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "CreateDataAdapter:SqlClient", "创建数据适配器时出错.", sSQL, bShowException, True)
             CreateDataAdapter = False
         End Try
     End Function
@@ -667,7 +668,7 @@ Partial Public Class MsSQL
             End Select
             oCmd.Dispose()
         Catch oExp As Exception
-            poEx.Show(oExp, "CreateDataAdapter:OleDb", "创建数据适配器时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "CreateDataAdapter:OleDb", "创建数据适配器时出错.", sSQL, bShowException, True)
             CreateDataAdapter = False
         End Try
     End Function
@@ -692,7 +693,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
         Catch oExp As Exception
             CreateDataAdapter = False
-            poEx.Show(oExp, "CreateDataAdapter:Odbc", "创建数据适配器时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "CreateDataAdapter:Odbc", "创建数据适配器时出错.", sSQL, bShowException, True)
         End Try
     End Function
 
@@ -729,7 +730,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
             DataSetFill = True
         Catch oExp As Exception
-            poEx.Show(oExp, "DataSetFill:SqlClient", "填充数据至DataSet时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "DataSetFill:SqlClient", "填充数据至DataSet时出错.", sSQL, bShowException, True)
             DataSetFill = False
         End Try
     End Function
@@ -757,7 +758,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
             DataSetFill = True
         Catch oExp As Exception
-            poEx.Show(oExp, "DataSetFill:OleDb", "填充数据至DataSet时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "DataSetFill:OleDb", "填充数据至DataSet时出错.", sSQL, bShowException, True)
             DataSetFill = False
         End Try
     End Function
@@ -785,7 +786,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
             DataSetFill = True
         Catch oExp As Exception
-            poEx.Show(oExp, "DataSetFill:OleDb", "填充数据至DataSet时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "DataSetFill:OleDb", "填充数据至DataSet时出错.", sSQL, bShowException, True)
             DataSetFill = False
         End Try
     End Function
@@ -814,7 +815,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
             DataTableFill = True
         Catch oExp As Exception
-            poEx.Show(oExp, "DataTableFill:SqlClient", "填充数据至DataTable时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "DataTableFill:SqlClient", "填充数据至DataTable时出错.", sSQL, bShowException, True)
             DataTableFill = False
         End Try
     End Function
@@ -836,7 +837,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
             DataTableFill = True
         Catch oExp As Exception
-            poEx.Show(oExp, "DataTableFill:OleDb", "填充数据至DataTable时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "DataTableFill:OleDb", "填充数据至DataTable时出错.", sSQL, bShowException, True)
             DataTableFill = False
         End Try
     End Function
@@ -858,7 +859,7 @@ Partial Public Class MsSQL
             oCmd.Dispose()
             DataTableFill = True
         Catch oExp As Exception
-            poEx.Show(oExp, "DataTableFill:Odbc", "填充数据至DataTable时出错.", sSQL, True, bShowException)
+            poEx.Show(oExp, "DataTableFill:Odbc", "填充数据至DataTable时出错.", sSQL, bShowException, True)
             DataTableFill = False
         End Try
     End Function
