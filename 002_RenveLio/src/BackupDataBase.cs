@@ -36,7 +36,7 @@ namespace RenveLio
                 oEventLog.Source = ServiceName;
 
                 //初始化任务;
-                poTaskFun = new TasksFun("", TasksFun.Qualanix_E_TaskType.Bak);
+                poTaskFun = new TasksFun("", TasksFun.Qualanix_E_TaskType.BackupDatabase);
                 if (poTaskFun.IsRegistered)
                 {
                     // The timer is enabled only when aTasks is an array, so CheckTasks never runs

@@ -68,7 +68,13 @@ Public Class Handling
                     ' stays "E:\WebSite\".
                     psAppPath = FmtPath(HttpContext.Current.Request.ServerVariables("APPL_PHYSICAL_PATH") & "\")
                 Case Else
-                    psAppPath = FmtPath(Application.StartupPath & "\")
+                    ' Under Mono's service host (mono-service) StartupPath is the host's folder; the
+                    ' service's own folder is the working folder that the host is given (-d:).
+                    If IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath) = "mono-service" Then
+                        psAppPath = FmtPath(Environment.CurrentDirectory & "\")
+                    Else
+                        psAppPath = FmtPath(Application.StartupPath & "\")
+                    End If
             End Select
         End If
         Return psAppPath

@@ -13,7 +13,7 @@ Public Module TestSetup
         AddHandler AppDomain.CurrentDomain.AssemblyResolve,
             Function(s, e)
                 If Not e.Name.StartsWith("System.Resources.Extensions,") Then Return Nothing
-                Return Assembly.LoadFrom(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(TestSetup).Assembly.Location), "System.Resources.Extensions.dll"))
+                Return Assembly.LoadFrom(IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(TestSetup).Assembly.CodeBase).LocalPath), "System.Resources.Extensions.dll"))
             End Function
     End Sub
 End Module
