@@ -4,7 +4,7 @@ Imports CyteLix
 Public Class Frm_ZalneRa
     Dim oForm As Frm_Tasks
     Dim bLogin As Boolean = False
-    Dim oTasksForms As TasksForms = New TasksForms("", TasksFun.Qualanix_E_TaskType.Qualanix_TT_BackupFiles)
+    Dim oTasksForms As TasksForms = New TasksForms("", TasksFun.Qualanix_E_TaskType.BackupFiles)
 
     Private Sub Frm_ZalneRa_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try

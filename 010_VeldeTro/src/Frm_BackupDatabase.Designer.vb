@@ -100,7 +100,7 @@ Partial Class Frm_BackupDatabase
         '
         'txtTaskCode
         '
-        Me.txtTaskCode.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.Code
+        Me.txtTaskCode.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_LN
         Me.txtTaskCode.Qualanix_Limits_Max = 0
         Me.txtTaskCode.Qualanix_Limits_Mini = 0
         Me.txtTaskCode.Location = New System.Drawing.Point(83, 3)
@@ -319,7 +319,7 @@ Partial Class Frm_BackupDatabase
         '
         'txtDB_ServerPort
         '
-        Me.txtDB_ServerPort.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.Port
+        Me.txtDB_ServerPort.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.N_Number
         Me.txtDB_ServerPort.Qualanix_Limits = True
         Me.txtDB_ServerPort.Qualanix_Limits_Max = 65535
         Me.txtDB_ServerPort.Qualanix_Limits_Mini = 0
@@ -363,7 +363,7 @@ Partial Class Frm_BackupDatabase
         '
         'txtDB_ConnectionTimeout
         '
-        Me.txtDB_ConnectionTimeout.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.Port
+        Me.txtDB_ConnectionTimeout.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.N_Number
         Me.txtDB_ConnectionTimeout.Qualanix_Limits_Max = 0
         Me.txtDB_ConnectionTimeout.Qualanix_Limits_Mini = 0
         Me.txtDB_ConnectionTimeout.Location = New System.Drawing.Point(458, 93)
@@ -536,7 +536,7 @@ Partial Class Frm_BackupDatabase
         '
         'txtBak_BackupPath
         '
-        Me.txtBak_BackupPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.Path
+        Me.txtBak_BackupPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
         Me.txtBak_BackupPath.Qualanix_Limits_Max = 0
         Me.txtBak_BackupPath.Qualanix_Limits_Mini = 0
         Me.txtBak_BackupPath.Location = New System.Drawing.Point(103, 3)

@@ -20,7 +20,7 @@ Friend Class Frm_BackupDatabase
             ' not keep the file mode.
             lblDB_ServerName.Text = "服务器名称："
             lblDB_DatabaseName.Text = "数据库名称："
-            txtDB_DatabaseName.Qualanix_DataType = Qualanix_TextType.Other
+            txtDB_DatabaseName.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_All
             ToolTips.SetToolTip(txtDB_DatabaseName, "")
             Select Case cboDB_Driver.Text
                 Case "SqlLocalDB"
@@ -36,7 +36,7 @@ Friend Class Frm_BackupDatabase
                     End If
                     txtDB_UID.Text = ""
                     lblDB_DatabaseName.Text = "数据库文件："
-                    txtDB_DatabaseName.Qualanix_DataType = Qualanix_TextType.File
+                    txtDB_DatabaseName.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_File
                     ToolTips.SetToolTip(txtDB_DatabaseName, "双击选择数据库")
                 Case "SqlExpress"
                     If txtDB_ServerName.Text.Trim = "" Then
@@ -50,7 +50,7 @@ Friend Class Frm_BackupDatabase
                     txtDB_ServerName.Text = ""
                     txtDB_UID.Text = ""
                     lblDB_DatabaseName.Text = "数据库文件："
-                    txtDB_DatabaseName.Qualanix_DataType = Qualanix_TextType.File
+                    txtDB_DatabaseName.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_File
                     ToolTips.SetToolTip(txtDB_DatabaseName, "双击选择数据库")
             End Select
 
@@ -62,7 +62,7 @@ Friend Class Frm_BackupDatabase
         ' The authentication items start with "0. " and "1. ". Only "0", SQL Server
         ' authentication, keeps the user name and password editable. Windows authentication clears
         ' and disables them.
-        If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.None, "", Qualanix_Position.Left, "", False) = "0" Then
+        If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False) = "0" Then
             txtDB_UID.Enabled = True
             txtDB_PWD.Enabled = True
         Else
@@ -106,7 +106,7 @@ Friend Class Frm_BackupDatabase
             Dim iDB_ConnectionTimeout As String = txtDB_ConnectionTimeout.Text
             ' VB converts the prefix string to Boolean: "1" (Windows) gives True and "0" (SQL
             ' Server) gives False.
-            Dim bDB_NTAuthentication As Boolean = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.None, "", Qualanix_Position.Left, "", False)
+            Dim bDB_NTAuthentication As Boolean = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
             Dim sConnectionString As String
             Dim sDisplayVersion As String = ""
             Dim olDB As New PellaNor.MsSQL("db.config", False, False, False, "SqlClient;SqlLocalDB;SqlExpress;OleDb;Odbc;Access")
@@ -205,7 +205,7 @@ Friend Class Frm_BackupDatabase
                 Return False
             End If
             ' A user name and password are required only for SQL Server authentication.
-            If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.None, "", Qualanix_Position.Left, "", False) = "0" Then
+            If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False) = "0" Then
                 If String.IsNullOrEmpty(txtDB_UID.Text) Then
                     MessageBox.Show("【" & Text & "】数据库连接设置中的[用户名]不能为空", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     txtDB_UID.Focus()
@@ -277,7 +277,7 @@ Friend Class Frm_BackupDatabase
                 .sDesc = txtTaskDesc.Text
                 .bCompleteShutdown = chkCompleteShutdown.Checked
                 .sDB_Driver = cboDB_Driver.Text
-                .sDB_NTAuthentication = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.None, "", Qualanix_Position.Left, "", False)
+                .sDB_NTAuthentication = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
                 .sDB_ServerName = txtDB_ServerName.Text
                 .iDB_ServerPort = Int32.Parse(txtDB_ServerPort.Text)
                 .sDB_UID = txtDB_UID.Text
@@ -313,10 +313,10 @@ Friend Class Frm_BackupDatabase
             ' The driver is set before the server name because its change handler may overwrite
             ' the server name (SqlLocalDB, Access). Setting the name afterwards keeps the stored
             ' value.
-            cboDB_Driver.Qualanix_Select(oStructure.sDB_Driver, Qualanix_SelectCondition.StartsWith)
+            cboDB_Driver.Qualanix_Select(oStructure.sDB_Driver, Qualanix_SelectCondition.Left)
             ' The authentication mode is set before the user name and password. Otherwise
             ' selecting Windows authentication would clear the credentials just loaded.
-            cboDB_NTAuthentication.Qualanix_Select(oStructure.sDB_NTAuthentication, Qualanix_SelectCondition.StartsWith)
+            cboDB_NTAuthentication.Qualanix_Select(oStructure.sDB_NTAuthentication, Qualanix_SelectCondition.Left)
             txtDB_ServerName.Text = oStructure.sDB_ServerName
             txtDB_ServerPort.Text = oStructure.iDB_ServerPort
             txtDB_UID.Text = oStructure.sDB_UID

@@ -288,7 +288,7 @@ Partial Class Frm_BackupFiles
         'txtSizeLT
         '
         Me.txtSizeLT.Dock = System.Windows.Forms.DockStyle.Top
-        Me.txtSizeLT.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtNumber_Integer
+        Me.txtSizeLT.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.N_Number
         Me.txtSizeLT.Qualanix_Limits_Max = 0
         Me.txtSizeLT.Qualanix_Limits_Mini = 0
         Me.txtSizeLT.Location = New System.Drawing.Point(63, 3)
@@ -300,7 +300,7 @@ Partial Class Frm_BackupFiles
         'txtSizeGT
         '
         Me.txtSizeGT.Dock = System.Windows.Forms.DockStyle.Top
-        Me.txtSizeGT.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtNumber_Integer
+        Me.txtSizeGT.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.N_Number
         Me.txtSizeGT.Qualanix_Limits_Max = 0
         Me.txtSizeGT.Qualanix_Limits_Mini = 0
         Me.txtSizeGT.Location = New System.Drawing.Point(433, 3)
@@ -613,7 +613,7 @@ Partial Class Frm_BackupFiles
         '
         'txtDstPath
         '
-        Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtFileName
+        Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
         Me.txtDstPath.Qualanix_Limits_Max = 0
         Me.txtDstPath.Qualanix_Limits_Mini = 0
         Me.txtDstPath.Location = New System.Drawing.Point(93, 3)
@@ -855,7 +855,7 @@ Partial Class Frm_BackupFiles
         '
         'txtSrcPath
         '
-        Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtFileName
+        Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
         Me.txtSrcPath.Qualanix_Limits_Max = 0
         Me.txtSrcPath.Qualanix_Limits_Mini = 0
         Me.txtSrcPath.Location = New System.Drawing.Point(93, 3)
@@ -987,7 +987,7 @@ Partial Class Frm_BackupFiles
         '
         'txtTaskCode
         '
-        Me.txtTaskCode.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtID
+        Me.txtTaskCode.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_LN
         Me.txtTaskCode.Qualanix_Limits_Max = 0
         Me.txtTaskCode.Qualanix_Limits_Mini = 0
         Me.txtTaskCode.Location = New System.Drawing.Point(83, 3)
@@ -1091,7 +1091,7 @@ Partial Class Frm_BackupFiles
         Me.listOnlyBackupDoc.FormattingEnabled = True
         Me.listOnlyBackupDoc.Qualanix_CharsPrompt = "请输入字符值"
         Me.listOnlyBackupDoc.Qualanix_EnableMenu = True
-        Me.listOnlyBackupDoc.Qualanix_ItemType = TorteVo.ListBoxEx.ItemType.FileName
+        Me.listOnlyBackupDoc.Qualanix_ItemType = TorteVo.ListBoxEx.ItemType.File
         Me.listOnlyBackupDoc.ItemHeight = 12
         Me.listOnlyBackupDoc.Location = New System.Drawing.Point(3, 17)
         Me.listOnlyBackupDoc.Name = "listOnlyBackupDoc"
@@ -1116,7 +1116,7 @@ Partial Class Frm_BackupFiles
         Me.listNotBackupDoc.FormattingEnabled = True
         Me.listNotBackupDoc.Qualanix_CharsPrompt = "请输入字符值"
         Me.listNotBackupDoc.Qualanix_EnableMenu = True
-        Me.listNotBackupDoc.Qualanix_ItemType = TorteVo.ListBoxEx.ItemType.FileName
+        Me.listNotBackupDoc.Qualanix_ItemType = TorteVo.ListBoxEx.ItemType.File
         Me.listNotBackupDoc.ItemHeight = 12
         Me.listNotBackupDoc.Location = New System.Drawing.Point(3, 17)
         Me.listNotBackupDoc.Name = "listNotBackupDoc"

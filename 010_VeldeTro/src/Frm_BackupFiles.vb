@@ -181,10 +181,10 @@ Friend Class Frm_BackupFiles
         Try
             '备份类型
             Me.cboBackupType.Items.Clear()
-            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.AllBackup) & ". 完全备份")
-            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.DiffBackup_MD5) & ". 差异备份 - 比较MD5值")
-            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.DiffBackup_LastModifyDate) & ". 差异备份 - 比较文件修改时间")
-            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.DiffBackup_OnylAddFile) & ". 差异备份 - 只备份新增文件")
+            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.Full) & ". 完全备份")
+            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.Defferential_MD5) & ". 差异备份 - 比较MD5值")
+            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.Defferential_Modify) & ". 差异备份 - 比较文件修改时间")
+            Me.cboBackupType.Items.Add(CStr(TasksFun.Qualanix_E_BackupFilesType.Defferential_AddNew) & ". 差异备份 - 只备份新增文件")
             Me.cboBackupType.Text = Me.cboBackupType.Items(0)
             '映射盘符
             Me.cboSrcMappedDrive.Items.Clear()
@@ -249,11 +249,11 @@ Friend Class Frm_BackupFiles
         Try
             ' Folder mode validates the paths as file names, and File mode as file paths.
             If Me.rbtnDataTypeFolder.Checked = True Then
-                Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtFileName
-                Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtFileName
+                Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
+                Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
             Else
-                Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtFilePath
-                Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.txtFilePath
+                Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_File
+                Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_File
                 '文件后缀名
                 Me.rbtnNotBackupExt.Checked = False
                 Me.rbtnOnlyBackupExt.Checked = False
@@ -417,14 +417,14 @@ Friend Class Frm_BackupFiles
             ' in InitControls must keep the "<number>. label" form. An item "2. xxx" yields 2. If
             ' the text has no such number, Integer.Parse throws and the catch below returns a
             ' partly filled task.
-            oTask.iBackupType = Integer.Parse(Me.cboBackupType.Qualanix_GetSeparatorStringValue(". ", BrameTro.ComboBoxEx.Qualanix_Position.None, "", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", False))
+            oTask.iBackupType = Integer.Parse(Me.cboBackupType.Qualanix_GetSeparatorStringValue(". ", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", False))
             If Me.rbtnDataTypeFolder.Checked = True Then
                 oTask.iDataType = TasksFun.Qualanix_E_BackupFilesDataType.Folder
             Else
                 oTask.iDataType = TasksFun.Qualanix_E_BackupFilesDataType.File
             End If
             If Me.rbtnSrcLocal.Checked = True Then
-                oTask.iSrcMedia = TasksFun.Qualanix_E_BackupFilesMedia.Localhost
+                oTask.iSrcMedia = TasksFun.Qualanix_E_BackupFilesMedia.Local
             Else
                 oTask.iSrcMedia = TasksFun.Qualanix_E_BackupFilesMedia.Share
             End If
@@ -436,7 +436,7 @@ Friend Class Frm_BackupFiles
             oTask.bSrcDisConnAndReConn = Me.chkSrcDisConnAndReConn.Checked
             oTask.bSrcAutoDisconnect = Me.chkSrcAutoDisconnect.Checked
             If Me.rbtnDstLocal.Checked = True Then
-                oTask.iDstMedia = TasksFun.Qualanix_E_BackupFilesMedia.Localhost
+                oTask.iDstMedia = TasksFun.Qualanix_E_BackupFilesMedia.Local
             Else
                 oTask.iDstMedia = TasksFun.Qualanix_E_BackupFilesMedia.Share
             End If
@@ -495,7 +495,7 @@ Friend Class Frm_BackupFiles
             Me.chkCompleteShutdown.Checked = oStructure.bCompleteShutdown
             ' This selects by the same number prefix that GetInformation parses, so it depends on
             ' the "<number>. label" item format too.
-            Me.cboBackupType.Qualanix_Select(CStr(oStructure.iBackupType), BrameTro.ComboBoxEx.Qualanix_SelectCondition.LeftMatch)
+            Me.cboBackupType.Qualanix_Select(CStr(oStructure.iBackupType), BrameTro.ComboBoxEx.Qualanix_SelectCondition.Left)
             '***************************************************************
             '数据类型
             '***************************************************************
@@ -510,7 +510,7 @@ Friend Class Frm_BackupFiles
             '***************************************************************
             '备份源类型
             '***************************************************************
-            If oStructure.iSrcMedia = TasksFun.Qualanix_E_BackupFilesMedia.Localhost Then
+            If oStructure.iSrcMedia = TasksFun.Qualanix_E_BackupFilesMedia.Local Then
                 ' Setting the media raises SrcType_Changed, which enables or disables the share
                 ' panel to match.
                 Me.rbtnSrcLocal.Checked = True
@@ -520,7 +520,7 @@ Friend Class Frm_BackupFiles
             '文件夹路径
             Me.txtSrcPath.Text = oStructure.sSrcPath
             '网络映射设置
-            Me.cboSrcMappedDrive.Qualanix_Select(oStructure.sSrcMappedDrive, BrameTro.ComboBoxEx.Qualanix_SelectCondition.FullMatch)
+            Me.cboSrcMappedDrive.Qualanix_Select(oStructure.sSrcMappedDrive, BrameTro.ComboBoxEx.Qualanix_SelectCondition.Equal)
             Me.txtSrcMappedPath.Text = oStructure.sSrcMappedPath
             Me.txtSrcUserID.Text = oStructure.sSrcUserID
             Me.txtSrcUserPwd.Text = oStructure.sSrcUserPwd
@@ -529,7 +529,7 @@ Friend Class Frm_BackupFiles
             '***************************************************************
             '备份目的类型
             '***************************************************************
-            If oStructure.iDstMedia = TasksFun.Qualanix_E_BackupFilesMedia.Localhost Then
+            If oStructure.iDstMedia = TasksFun.Qualanix_E_BackupFilesMedia.Local Then
                 Me.rbtnDstLocal.Checked = True
             Else
                 Me.rbtnDstShare.Checked = True
@@ -537,7 +537,7 @@ Friend Class Frm_BackupFiles
             '文件夹路径
             Me.txtDstPath.Text = oStructure.sDstPath
             '网络映射设置
-            Me.cboDstMappedDrive.Qualanix_Select(oStructure.sDstMappedDrive, BrameTro.ComboBoxEx.Qualanix_SelectCondition.FullMatch)
+            Me.cboDstMappedDrive.Qualanix_Select(oStructure.sDstMappedDrive, BrameTro.ComboBoxEx.Qualanix_SelectCondition.Equal)
             Me.txtDstMappedPath.Text = oStructure.sDstMappedPath
             Me.txtDstUserID.Text = oStructure.sDstUserID
             Me.txtDstUserPwd.Text = oStructure.sDstUserPwd

@@ -305,7 +305,7 @@ Partial Class Frm_ExecuteTime
         Me.listOtherTime.FormattingEnabled = True
         Me.listOtherTime.Qualanix_CharsPrompt = "请输入字符值"
         Me.listOtherTime.Qualanix_EnableMenu = True
-        Me.listOtherTime.Qualanix_ItemType = TorteVo.ListBoxEx.ItemType.NUMERIC_ASC
+        Me.listOtherTime.Qualanix_ItemType = TorteVo.ListBoxEx.ItemType.DateTime
         Me.listOtherTime.Location = New System.Drawing.Point(65, 391)
         Me.listOtherTime.MultiColumn = True
         Me.listOtherTime.Name = "listOtherTime"

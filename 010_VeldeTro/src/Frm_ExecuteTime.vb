@@ -84,12 +84,12 @@ Friend Class Frm_ExecuteTime
         ' runs twice and reads the current state each time.
         If rbtnCycleDate.Checked Then
             '按日期
-            chklistWeeks.Qualanix_CheckedItems(ZalreNex.CheckedListBoxEx.Qualanix_CheckType.Qualanix_UnChecked)
+            chklistWeeks.Qualanix_CheckedItems(ZalreNex.CheckedListBoxEx.Qualanix_CheckType.CheckNot)
             chklistWeeks.Enabled = False
             chklistDays.Enabled = True
         ElseIf rbtnCycleWeek.Checked Then
             '按星期
-            chklistDays.Qualanix_CheckedItems(ZalreNex.CheckedListBoxEx.Qualanix_CheckType.Qualanix_UnChecked)
+            chklistDays.Qualanix_CheckedItems(ZalreNex.CheckedListBoxEx.Qualanix_CheckType.CheckNot)
             chklistDays.Enabled = False
             chklistWeeks.Enabled = True
         End If

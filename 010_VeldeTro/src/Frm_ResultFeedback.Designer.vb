@@ -295,7 +295,7 @@ Partial Class Frm_ResultFeedback
         '
         'txtSmtpHost
         '
-        Me.txtSmtpHost.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.NetHost
+        Me.txtSmtpHost.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_All
         Me.txtSmtpHost.Qualanix_Limits_Max = 0
         Me.txtSmtpHost.Qualanix_Limits_Mini = 0
         Me.txtSmtpHost.Location = New System.Drawing.Point(123, 3)
@@ -306,7 +306,7 @@ Partial Class Frm_ResultFeedback
         '
         'txtSmtpPort
         '
-        Me.txtSmtpPort.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.TCPPorts
+        Me.txtSmtpPort.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.N_Number
         Me.txtSmtpPort.Qualanix_Limits_Max = 65535
         Me.txtSmtpPort.Qualanix_Limits_Mini = 0
         Me.txtSmtpPort.Location = New System.Drawing.Point(460, 3)
@@ -318,7 +318,7 @@ Partial Class Frm_ResultFeedback
         '
         'txtSmtpAccount
         '
-        Me.txtSmtpAccount.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.NetHost
+        Me.txtSmtpAccount.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_All
         Me.txtSmtpAccount.Qualanix_Limits_Max = 0
         Me.txtSmtpAccount.Qualanix_Limits_Mini = 0
         Me.txtSmtpAccount.Location = New System.Drawing.Point(123, 33)
@@ -329,7 +329,7 @@ Partial Class Frm_ResultFeedback
         '
         'txtSmtpPassword
         '
-        Me.txtSmtpPassword.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.NetHost
+        Me.txtSmtpPassword.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_All
         Me.txtSmtpPassword.Qualanix_Limits_Max = 0
         Me.txtSmtpPassword.Qualanix_Limits_Mini = 0
         Me.txtSmtpPassword.Location = New System.Drawing.Point(460, 33)
@@ -341,7 +341,7 @@ Partial Class Frm_ResultFeedback
         '
         'txtToAddress
         '
-        Me.txtToAddress.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.NetHost
+        Me.txtToAddress.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.C_All
         Me.txtToAddress.Qualanix_Limits_Max = 0
         Me.txtToAddress.Qualanix_Limits_Mini = 0
         Me.txtToAddress.Location = New System.Drawing.Point(123, 63)

@@ -182,7 +182,7 @@ Friend Class Frm_ResultFeedback
             ' Stores the part of the item text before ". ", so "1. 启用" gives "1". SetInformation
             ' matches it back with EqualsSepStringBefore, so the "1"/"0" prefixes in InitControls
             ' must stay.
-            oStructure.sEnableSSL = cboEnableSSL.Qualanix_GetSeparatorStringValue(". ", BrameTro.ComboBoxEx.Qualanix_Position.None, "", BrameTro.ComboBoxEx.Qualanix_Position.Before, "", False)
+            oStructure.sEnableSSL = cboEnableSSL.Qualanix_GetSeparatorStringValue(". ", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", BrameTro.ComboBoxEx.Qualanix_Position.Front, "", False)
             oStructure.sMsgSvrUrl = txtMsgSvrUrl.Text
             ' The item text itself is stored, and SetInformation selects it back with EqualsText.
             oStructure.sMsgMethod = cboMsgMethod.Text
@@ -224,9 +224,9 @@ Friend Class Frm_ResultFeedback
             txtSmtpAccount.Text = oStructure.sSmtpAccount
             txtSmtpPassword.Text = oStructure.sSmtpPasswrod
             txtToAddress.Text = oStructure.sToAddress
-            cboEnableSSL.Qualanix_Select(oStructure.sEnableSSL, EqualsSepStringBefore)
+            cboEnableSSL.Qualanix_Select(oStructure.sEnableSSL, BrameTro.ComboBoxEx.Qualanix_SelectCondition.Left)
             txtMsgSvrUrl.Text = oStructure.sMsgSvrUrl
-            cboMsgMethod.Qualanix_Select(oStructure.sMsgMethod, EqualsText)
+            cboMsgMethod.Qualanix_Select(oStructure.sMsgMethod, BrameTro.ComboBoxEx.Qualanix_SelectCondition.Equal)
             txtUID.Text = oStructure.sMsgSvrUID
             txtPWD.Text = oStructure.sMsgSvrPWD
             txtMsgRecCell.Text = oStructure.sMsgRecCell

@@ -49,17 +49,17 @@ Friend Class Frm_TaskEdit
         ' other type leaves no tabs, hence the count check below.
         Select Case poTaskFun.piTaskType
 
-            Case Qualanix_E_TaskType.BF
+            Case Qualanix_E_TaskType.BackupFiles
                 OpenFormInTabControl(oFrm_BackupFiles)
                 OpenFormInTabControl(oFrm_ExecuteTime)
                 OpenFormInTabControl(oFrm_ResultFeedback)
 
-            Case Qualanix_E_TaskType.BD
+            Case Qualanix_E_TaskType.BackupDatabase
                 OpenFormInTabControl(oFrm_BackupDatabase)
                 OpenFormInTabControl(oFrm_ExecuteTime)
                 OpenFormInTabControl(oFrm_ResultFeedback)
 
-            Case Qualanix_E_TaskType.PM
+            Case Qualanix_E_TaskType.PlayMusic
                 OpenFormInTabControl(oFrm_PlayMusic)
                 OpenFormInTabControl(oFrm_ExecuteTime)
                 OpenFormInTabControl(oFrm_ResultFeedback)
@@ -80,7 +80,7 @@ Friend Class Frm_TaskEdit
 
         '将任务信息显示在窗体上
         Select Case poTaskFun.piTaskType
-            Case Qualanix_E_TaskType.BF
+            Case Qualanix_E_TaskType.BackupFiles
                 oFrm_BackupFiles.SetInformation(poTaskInfo.bfTask)
 
                 '执行时间
@@ -89,7 +89,7 @@ Friend Class Frm_TaskEdit
                 '结果反馈
                 oFrm_ResultFeedback.SetInformation(poTaskInfo.Feedback)
 
-            Case Qualanix_E_TaskType.BD
+            Case Qualanix_E_TaskType.BackupDatabase
                 '备份数据库任务
                 oFrm_BackupDatabase.SetInformation(poTaskInfo.bdTask)
 
@@ -99,7 +99,7 @@ Friend Class Frm_TaskEdit
                 '结果反馈
                 oFrm_ResultFeedback.SetInformation(poTaskInfo.Feedback)
 
-            Case Qualanix_E_TaskType.PM
+            Case Qualanix_E_TaskType.PlayMusic
                 '执行时间
                 oFrm_ExecuteTime.SetInformation(poTaskInfo.ExecuteTime)
 
@@ -127,7 +127,7 @@ Friend Class Frm_TaskEdit
             Dim bIsOK As Boolean = False
 
             Select Case poTaskFun.piTaskType
-                Case Qualanix_E_TaskType.BF
+                Case Qualanix_E_TaskType.BackupFiles
                     ' Checks run in tab order and stop at the first failing sub-form, so later
                     ' tabs are not checked until earlier ones pass.
                     bIsOK = oFrm_BackupFiles.InputCheck
@@ -144,7 +144,7 @@ Friend Class Frm_TaskEdit
                     '结果反馈检测
                     bIsOK = bIsOK And oFrm_ResultFeedback.InputCheck
 
-                Case Qualanix_E_TaskType.BD
+                Case Qualanix_E_TaskType.BackupDatabase
                     '备份数据库任务
                     bIsOK = oFrm_BackupDatabase.InputCheck
                     If bIsOK = False Then
@@ -160,7 +160,7 @@ Friend Class Frm_TaskEdit
                     '结果反馈检测
                     bIsOK = bIsOK And oFrm_ResultFeedback.InputCheck()
 
-                Case Qualanix_E_TaskType.PM
+                Case Qualanix_E_TaskType.PlayMusic
 
             End Select
 
@@ -171,7 +171,7 @@ Friend Class Frm_TaskEdit
                 ' carry the edited values.
                 Dim tTaskInfo As Qualanix_S_TaskInformation = New Qualanix_S_TaskInformation
                 Select Case poTaskFun.piTaskType
-                    Case Qualanix_E_TaskType.BF
+                    Case Qualanix_E_TaskType.BackupFiles
                         tTaskInfo.bfTask = oFrm_BackupFiles.GetInformation
 
                         tTaskInfo.sCode = tTaskInfo.bfTask.sCode
@@ -180,14 +180,14 @@ Friend Class Frm_TaskEdit
                         ' before.
                         tTaskInfo.iStatus = Qualanix_E_TaskStatus.Invalid
 
-                    Case Qualanix_E_TaskType.BD
+                    Case Qualanix_E_TaskType.BackupDatabase
                         tTaskInfo.bdTask = oFrm_BackupDatabase.GetInformation
 
                         tTaskInfo.sCode = tTaskInfo.bdTask.sCode
                         tTaskInfo.sDesc = tTaskInfo.bdTask.sDesc
                         tTaskInfo.iStatus = Qualanix_E_TaskStatus.Invalid
 
-                    Case Qualanix_E_TaskType.PM
+                    Case Qualanix_E_TaskType.PlayMusic
 
                 End Select
 
@@ -224,17 +224,17 @@ Friend Class Frm_TaskEdit
 
             Select Case poTaskFun.piTaskType
 
-                Case Qualanix_E_TaskType.BF
+                Case Qualanix_E_TaskType.BackupFiles
                     oFrm_BackupFiles.Close()
                     oFrm_ExecuteTime.Close()
                     oFrm_ResultFeedback.Close()
 
-                Case Qualanix_E_TaskType.BD
+                Case Qualanix_E_TaskType.BackupDatabase
                     oFrm_BackupDatabase.Close()
                     oFrm_ExecuteTime.Close()
                     oFrm_ResultFeedback.Close()
 
-                Case Qualanix_E_TaskType.PM
+                Case Qualanix_E_TaskType.PlayMusic
                     oFrm_PlayMusic.Close()
                     oFrm_ExecuteTime.Close()
                     oFrm_ResultFeedback.Close()

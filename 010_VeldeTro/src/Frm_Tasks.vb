@@ -204,7 +204,7 @@ Public Class Frm_Tasks
   End Sub
 
   Private Sub rbtnRunAsManual_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnRunAsManual.Click
-    Me.SetRunMode(TasksFun.Qualanix_E_RunMode.Manual)
+    Me.SetRunMode(TasksFun.Qualanix_E_RunMode.RunAsManual)
   End Sub
 
   Private Sub rbtnRunAsService_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnRunAsService.CheckedChanged
@@ -222,7 +222,7 @@ Public Class Frm_Tasks
   ''' code, so starting the form never reinstalls anything.
   ''' </summary>
   Private Sub rbtnRunAsService_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnRunAsService.Click
-    Me.SetRunMode(TasksFun.Qualanix_E_RunMode.Service)
+    Me.SetRunMode(TasksFun.Qualanix_E_RunMode.RunAsService)
   End Sub
 
   Private Sub rbtnRunAsForm_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtnRunAsForm.CheckedChanged
@@ -241,7 +241,7 @@ Public Class Frm_Tasks
   End Sub
 
   Private Sub rbtnRunAsForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnRunAsForm.Click
-    Me.SetRunMode(TasksFun.Qualanix_E_RunMode.Form)
+    Me.SetRunMode(TasksFun.Qualanix_E_RunMode.RunAsForm)
   End Sub
 
   Private Sub flbLogFiles_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles flbLogFiles.KeyUp
@@ -302,9 +302,9 @@ Public Class Frm_Tasks
 
       '根据运行方式设置当前进入系统时的单选框及是否启动定时器
       Select Case poTaskFun.GetTask_RunMode()
-        Case TasksFun.Qualanix_E_RunMode.Service
+        Case TasksFun.Qualanix_E_RunMode.RunAsService
           rbtnRunAsService.Checked = True
-        Case TasksFun.Qualanix_E_RunMode.Form
+        Case TasksFun.Qualanix_E_RunMode.RunAsForm
           rbtnRunAsForm.Checked = True
         Case Else
           Me.rbtnRunAsManual.Checked = True
@@ -358,16 +358,16 @@ Public Class Frm_Tasks
             Case TasksFun.Qualanix_E_TaskStatus.Normal
               sStatus = "正常"
 
-            Case TasksFun.Qualanix_E_TaskStatus.Ready
+            Case TasksFun.Qualanix_E_TaskStatus.Waiting
               sStatus = "等待执行"
 
             Case TasksFun.Qualanix_E_TaskStatus.Running
               sStatus = "运行中"
 
-            Case TasksFun.Qualanix_E_TaskStatus.Err
+            Case TasksFun.Qualanix_E_TaskStatus.Wrong
               sStatus = "出错"
 
-            Case TasksFun.Qualanix_E_TaskStatus.Stop
+            Case TasksFun.Qualanix_E_TaskStatus.Stoped
               sStatus = "停止"
 
             Case Else
@@ -419,16 +419,16 @@ Public Class Frm_Tasks
             Case TasksFun.Qualanix_E_TaskStatus.Normal
               sStatus = "正常"
 
-            Case TasksFun.Qualanix_E_TaskStatus.Ready
+            Case TasksFun.Qualanix_E_TaskStatus.Waiting
               sStatus = "等待执行"
 
             Case TasksFun.Qualanix_E_TaskStatus.Running
               sStatus = "运行中"
 
-            Case TasksFun.Qualanix_E_TaskStatus.Err
+            Case TasksFun.Qualanix_E_TaskStatus.Wrong
               sStatus = "出错"
 
-            Case TasksFun.Qualanix_E_TaskStatus.Stop
+            Case TasksFun.Qualanix_E_TaskStatus.Stoped
               sStatus = "停止"
 
             Case Else
@@ -484,13 +484,13 @@ Public Class Frm_Tasks
   Private Sub SetRunMode(ByVal iRunMode As TasksFun.Qualanix_E_RunMode)
 
     Select Case iRunMode
-      Case TasksFun.Qualanix_E_RunMode.Manual
+      Case TasksFun.Qualanix_E_RunMode.RunAsManual
 
-      Case TasksFun.Qualanix_E_RunMode.Service
+      Case TasksFun.Qualanix_E_RunMode.RunAsService
         If Not InstallService("Install") Then
           Exit Sub
         End If
-      Case TasksFun.Qualanix_E_RunMode.Form
+      Case TasksFun.Qualanix_E_RunMode.RunAsForm
         If Not AutoStartUp("Install") Then
           Exit Sub
         End If

@@ -44,6 +44,7 @@ Public Class TasksFun
         Running
         Wrong
         Stoped
+        Invalid
     End Enum
 
     Public gen As QualanixClass.GF
