@@ -81,6 +81,9 @@ Public Class Frm_ZalneRa
     End Sub
     Private Sub Frm_ZalneRa_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
+            ' Resize also fires while InitializeComponent sizes the form; making it visible then would
+            ' raise Load and Shown (and the licence check's Close) before the program runs the form.
+            If Not Me.Created Then Exit Sub
             ' Hiding when minimized leaves only the tray icon; double-clicking it restores the
             ' window.
             If Me.WindowState = FormWindowState.Minimized Then

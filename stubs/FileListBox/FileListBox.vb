@@ -1,7 +1,7 @@
 ''' <summary>
 ''' STAND-IN for the VB6 compatibility library's FileListBox (Microsoft.VisualBasic.Compatibility.VB6), which
 ''' can't be had under Mono: a ListBox that lists the names of the files in Path that match Pattern (patterns
-''' separated by ";"), with the members the task forms' log tab uses.
+''' separated by ";", matched whatever the case), with the members the task forms' log tab uses.
 ''' </summary>
 Public Class FileListBox
     Inherits System.Windows.Forms.ListBox
@@ -47,11 +47,10 @@ Public Class FileListBox
         Items.Clear()
         If psPath <> "" AndAlso IO.Directory.Exists(psPath) Then
             Dim asNames As New SortedSet(Of String)(StringComparer.OrdinalIgnoreCase)
-            For Each sPattern As String In psPattern.Split(";"c)
-                If sPattern.Trim = "" Then Continue For
-                For Each sFile As String In IO.Directory.GetFiles(psPath, sPattern.Trim)
-                    asNames.Add(IO.Path.GetFileName(sFile))
-                Next
+            ' Names match the patterns whatever their case, as on Windows.
+            For Each sFile As String In IO.Directory.GetFiles(psPath)
+                Dim sName As String = IO.Path.GetFileName(sFile)
+                If psPattern.Split(";"c).Any(Function(p) p.Trim <> "" AndAlso LCase(sName) Like LCase(p.Trim)) Then asNames.Add(sName)
             Next
             For Each sName As String In asNames
                 Items.Add(sName)

@@ -12,7 +12,7 @@ Public Module Dialogs
     End Sub
 End Module
 
-''' <summary>Answers the next message box (Mono's MessageBox is a form of its own) with its first button; the action gets its text.</summary>
+''' <summary>Answers the next message box (Mono's MessageBox is a form of its own) with its first button (OK or Yes); the action gets its text.</summary>
 Public Module MessageBoxes
     Private ReadOnly poAnswered As New HashSet(Of Form)
 
@@ -24,7 +24,7 @@ Public Module MessageBoxes
                                     oTimer.Stop()
                                     poAnswered.Add(f)
                                     Dim sText As String = CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
-                                    f.DialogResult = DialogResult.OK
+                                    f.Controls.OfType(Of Button).First.PerformClick()
                                     aAnswer(sText)
                                 End Sub
         oTimer.Start()

@@ -33,15 +33,6 @@ Public Class TasksFunTests
                                                      .sWeeks = "", .sHours = "2", .sMinutes = "30", .sSeconds = "0", .sOtherTimes = sOtherTimes})
     End Function
 
-    ''' <summary>The task forms leave every text field "" rather than Nothing; so does this.</summary>
-    Private Shared Function Blank(Of T)(ByVal o As T) As T
-        Dim boxed As ValueType = CType(CObj(o), ValueType) ' not Object: VB would copy the boxed structure on each call
-        For Each f As FieldInfo In GetType(T).GetFields().Where(Function(x) x.FieldType Is GetType(String))
-            If f.GetValue(boxed) Is Nothing Then f.SetValue(boxed, "")
-        Next
-        Return CType(CObj(boxed), T)
-    End Function
-
     Private Function FilesTask(ByVal sCode As String, ByVal iType As Qualanix_E_BackupFilesType) As Qualanix_S_TaskInformation
         Dim t As New Qualanix_S_TaskInformation With {.sCode = sCode, .sDesc = "文档备份", .iStatus = Qualanix_E_TaskStatus.Normal}
         t.bfTask = New Qualanix_S_BackupFiles With {.sCode = sCode, .sDesc = t.sDesc, .iBackupType = iType, .iDataType = Qualanix_E_BackupFilesDataType.Folder,

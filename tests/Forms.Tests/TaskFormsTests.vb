@@ -1,0 +1,147 @@
+Imports System.IO
+Imports System.Reflection
+Imports CyteLix
+Imports CyteLix.TasksFun
+Imports VeldeTro
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>The task forms as the tray program joins them (TasksForms), begun behind the licence check.</summary>
+Public Class TaskFormsTests
+    Implements IDisposable
+
+    Private ReadOnly psDir As String = Path.Combine(Path.GetTempPath(), "forms_" & Guid.NewGuid.ToString("N")) & "/"
+
+    Public Sub New()
+        RedirectResourceReader()
+        Directory.CreateDirectory(psDir & "src")
+        GetType(MilaRa.Handling).GetField("psAppPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Mod_Tasks.poEx, psDir)
+        psLogPath = psDir & "Log"
+        Dim oForms As New TasksForms(psDir & "Tasks.BackupFiles.xml", Qualanix_E_TaskType.BackupFiles)
+        Assert.False(oForms.IsRegistered) ' the licence check stays in force
+        poTaskFun.IsRegistered = True
+        poTaskFun.piTaskType = Qualanix_E_TaskType.BackupFiles
+        poTaskFun.psConfigFile = psDir & "Tasks.BackupFiles.xml"
+        File.WriteAllText(poTaskFun.psConfigFile, "<Tasks></Tasks>")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(psDir, True)
+    End Sub
+
+    Private Sub AddTask(ByVal sCode As String, ByVal sDesc As String)
+        Dim t As New Qualanix_S_TaskInformation With {.sCode = sCode, .sDesc = sDesc, .iStatus = Qualanix_E_TaskStatus.Normal}
+        t.bfTask = Blank(New Qualanix_S_BackupFiles With {.sCode = sCode, .sDesc = sDesc, .iBackupType = Qualanix_E_BackupFilesType.Full,
+            .iDataType = Qualanix_E_BackupFilesDataType.Folder, .iSrcMedia = Qualanix_E_BackupFilesMedia.Local, .sSrcPath = psDir & "src",
+            .iDstMedia = Qualanix_E_BackupFilesMedia.Local, .sDstPath = psDir & "dst_" & sCode})
+        t.ExecuteTime = Blank(New Qualanix_S_TaskExecuteTime With {.sCode = sCode, .sCycle = "date", .sYears = (Today.Year + 1).ToString, .sMonths = "1",
+            .sDays = "1", .sHours = "2", .sMinutes = "30", .sSeconds = "0"})
+        t.Feedback = Blank(New Qualanix_S_TaskResultFeedback With {.sCode = sCode, .sMsgMethod = "get"})
+        Assert.True(poTaskFun.SaveTaskInfo(t))
+    End Sub
+
+    Private Shared Sub Raise(ByVal f As Object, ByVal sHandler As String, ByVal e As EventArgs)
+        f.GetType.GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, e})
+    End Sub
+
+    Private Shared Function Column(ByVal f As Frm_Tasks, ByVal i As Integer) As String()
+        Return f.lvTask.Items.Cast(Of ListViewItem).Select(Function(x) x.SubItems(i).Text).ToArray
+    End Function
+
+    <Fact>
+    Public Sub TaskListShowsTheTasksAndSortsByAColumn()
+        AddTask("T01", "文档")
+        AddTask("T02", "图片")
+        Using f As New Frm_Tasks
+            f.Show()
+            Assert.Equal({"T01", "T02"}, Column(f, 0))
+            Dim it As ListViewItem = f.lvTask.Items(1)
+            Assert.Equal({"", (Today.Year + 1) & "-01-01 02:30:00", "正常", "图片"}, {it.SubItems(1).Text, it.SubItems(2).Text, it.SubItems(3).Text, it.SubItems(4).Text})
+            ' the first click sorts down (its header shows ▽), the next one up
+            Raise(f, "lvTask_ColumnClick", New ColumnClickEventArgs(0))
+            Assert.Equal({"T02", "T01"}, Column(f, 0))
+            Assert.Equal("任务编号 ▽", f.lvTask.Columns(0).Text)
+            Raise(f, "lvTask_ColumnClick", New ColumnClickEventArgs(0))
+            Assert.Equal({"T01", "T02"}, Column(f, 0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteATaskAndRunOneNow()
+        File.WriteAllText(psDir & "src/a.txt", "aaa")
+        AddTask("T01", "图片")
+        AddTask("T02", "文档")
+        Using f As New Frm_Tasks
+            f.Show()
+            f.lvTask.Items(0).Selected = True
+            Dim sAsked As String = ""
+            AnswerMessageBox(Sub(s) sAsked = s)
+            f.btnDelete.PerformClick()
+            Assert.Equal("确定要删除选择的任务[ T01 ]吗？", sAsked)
+            Assert.Equal({"T02"}, Column(f, 0))
+            f.lvTask.Items(0).Selected = True
+            f.btnExecute.PerformClick()
+            Assert.StartsWith(Today.ToString("yyyy-MM-dd"), f.lvTask.Items(0).SubItems(1).Text)
+            For i As Integer = 1 To 100
+                If File.Exists(psDir & "dst_T02/a.txt") Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal("aaa", File.ReadAllText(psDir & "dst_T02/a.txt"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunModesInTheWindowAndByHand()
+        AddTask("T01", "图片")
+        Using f As New Frm_Tasks
+            f.Show()
+            Assert.True(f.rbtnRunAsManual.Checked)
+            f.rbtnRunAsForm.PerformClick()
+            Assert.Equal(Qualanix_E_RunMode.RunAsForm, poTaskFun.GetTask_RunMode())
+            Assert.True(f.TimerTasks.Enabled)
+            Dim sRun As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+            Assert.Equal(Application.ExecutablePath, Microsoft.Win32.Registry.GetValue(sRun, "QualanixBackupFiles", Nothing))
+            f.rbtnRunAsManual.PerformClick()
+            Assert.Equal(Qualanix_E_RunMode.RunAsManual, poTaskFun.GetTask_RunMode())
+            Assert.False(f.TimerTasks.Enabled)
+            Assert.Null(Microsoft.Win32.Registry.GetValue(sRun, "QualanixBackupFiles", Nothing))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheWindowTimerStartsADueTask()
+        File.WriteAllText(psDir & "src/a.txt", "aaa")
+        AddTask("T01", "图片")
+        poTaskFun.aTasks(0).ExecuteTime.sNextExecuteTime = Now.AddSeconds(2).ToString("yyyy-MM-dd HH:mm:ss")
+        Using f As New Frm_Tasks
+            f.Show()
+            f.TimerTasks.Enabled = True
+            For i As Integer = 1 To 60
+                Application.DoEvents()
+                If File.Exists(psDir & "dst_T01/a.txt") Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(File.Exists(psDir & "dst_T01/a.txt"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogTabListsShowsAndDeletesLogFiles()
+        Directory.CreateDirectory(psLogPath)
+        File.WriteAllText(psLogPath & "/QualanixEvent_Tasks_20261201.Log", "事件内容: 任务启动")
+        File.WriteAllText(psLogPath & "/notes.txt", "x")
+        Using f As New Frm_Tasks
+            f.Show()
+            Assert.Equal({"QualanixEvent_Tasks_20261201.Log"}, f.flbLogFiles.Items.Cast(Of String).ToArray)
+            f.flbLogFiles.SelectedIndex = 0
+            Assert.Equal("事件内容: 任务启动", f.rtxtLogContent.Text)
+            File.WriteAllText(psLogPath & "/Qualanix_Tasks_20261202.Log", "错误")
+            Raise(f, "flbLogFiles_KeyUp", New KeyEventArgs(Keys.F5))
+            Assert.Equal(2, f.flbLogFiles.Items.Count)
+            f.flbLogFiles.FileName = "QualanixEvent_Tasks_20261201.Log"
+            Raise(f, "flbLogFiles_KeyUp", New KeyEventArgs(Keys.Delete))
+            Assert.False(File.Exists(psLogPath & "/QualanixEvent_Tasks_20261201.Log"))
+            Assert.Equal({"Qualanix_Tasks_20261202.Log"}, f.flbLogFiles.Items.Cast(Of String).ToArray)
+        End Using
+    End Sub
+End Class
