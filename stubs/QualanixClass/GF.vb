@@ -168,14 +168,14 @@ Public Class GF
         End Try
     End Function
 
-    ''' <summary>The kind of the drive sDrive ("Z:"); NoRootDirectory when there is no such drive.</summary>
+    ''' <summary>The kind of the drive sDrive ("Z:"); Unknown when no drive uses that letter (it is free to map).</summary>
     Public Function GetDriveType(ByVal sDrive As String, ByVal bShowException As Boolean) As DriveType
         Try
             Dim oDrive As New DriveInfo(sDrive)
-            If Not oDrive.RootDirectory.Exists Then Return DriveType.NoRootDirectory
+            If Not oDrive.RootDirectory.Exists Then Return DriveType.Unknown
             Return oDrive.DriveType
         Catch ex As Exception
-            Return DriveType.NoRootDirectory
+            Return DriveType.Unknown
         End Try
     End Function
 

@@ -125,6 +125,46 @@ Public Class TaskFormsTests
         End Using
     End Sub
 
+    Private Shared Function SubForm(Of T)(ByVal oEdit As Form, ByVal sField As String) As T
+        Return CType(oEdit.GetType.GetField(sField, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oEdit), T)
+    End Function
+
+    <Fact>
+    Public Sub AddATaskThroughTheEditFormWithItsInputChecks()
+        Dim asMessages As New List(Of String)
+        Using f As New Frm_Tasks
+            f.Show()
+            AnswerDialog(Of Frm_TaskEdit)(Sub(oEdit)
+                                      Dim bf As Frm_BackupFiles = SubForm(Of Frm_BackupFiles)(oEdit, "oFrm_BackupFiles")
+                                      Dim et As Frm_ExecuteTime = SubForm(Of Frm_ExecuteTime)(oEdit, "oFrm_ExecuteTime")
+                                      AnswerMessageBox(Sub(sText)
+                                                           asMessages.Add(sText)
+                                                           bf.txtTaskCode.Text = "T09"
+                                                           bf.txtSrcPath.Text = psDir & "src"
+                                                           bf.txtDstPath.Text = psDir & "dst"
+                                                           et.chklistYears.Qualanix_LotCheckedItems((Today.Year + 1).ToString)
+                                                           et.chklistMonths.Qualanix_LotCheckedItems("1")
+                                                           et.chklistDays.Qualanix_LotCheckedItems("1")
+                                                           et.chklistHours.Qualanix_LotCheckedItems("2")
+                                                           et.chklistMinutes.Qualanix_LotCheckedItems("30")
+                                                           et.chklistSeconds.Qualanix_LotCheckedItems("0")
+                                                           AnswerMessageBox(Sub(sSaved)
+                                                                                asMessages.Add(sSaved)
+                                                                                oEdit.Close()
+                                                                            End Sub)
+                                                           oEdit.btnSave.PerformClick()
+                                                       End Sub)
+                                      oEdit.btnSave.PerformClick()
+                                  End Sub)
+            f.btnEdit.PerformClick()
+            Assert.Matches("^【.*】\[任务编号\]不能为空$", asMessages(0))
+            Assert.Equal("保存成功！", asMessages(1))
+            Assert.Equal({"T09"}, Column(f, 0))
+            Assert.Equal((Today.Year + 1) & "-01-01 02:30:00", f.lvTask.Items(0).SubItems(2).Text)
+        End Using
+        Assert.Equal(psDir & "dst", poTaskFun.GetTaskInfo("T09").bfTask.sDstPath)
+    End Sub
+
     <Fact>
     Public Sub LogTabListsShowsAndDeletesLogFiles()
         Directory.CreateDirectory(psLogPath)
