@@ -22,8 +22,11 @@ namespace Service.Tests
 
         public void Dispose() { Directory.Delete(psDir, true); }
 
-        private string EventLog() =>
-            File.ReadAllText(psDir + "Log/QualanixEvent_Tasks_" + DateTime.Today.ToString("yyyyMMdd") + ".Log");
+        private string EventLog()
+        {
+            string sFile = psDir + "Log/QualanixEvent_Tasks_" + DateTime.Today.ToString("yyyyMMdd") + ".Log";
+            return File.Exists(sFile) ? File.ReadAllText(sFile) : "";
+        }
 
         private static void WaitUntil(Func<bool> done)
         {
@@ -37,7 +40,7 @@ namespace Service.Tests
             foreach (string sFile in Directory.GetFiles(sBin)) File.Copy(sFile, psDir + Path.GetFileName(sFile));
             var psi = new ProcessStartInfo("mono-service", "-l:" + psDir + "svc.lock -d:" + psDir + " RenveLio.exe") { UseShellExecute = false, WorkingDirectory = psDir };
             Process.Start(psi).WaitForExit();
-            WaitUntil(() => File.Exists(psDir + "svc.lock") && Directory.Exists(psDir + "Log"));
+            WaitUntil(() => File.Exists(psDir + "svc.lock"));
             try
             {
                 WaitUntil(() => EventLog().Contains("软件未注册"));
