@@ -166,6 +166,51 @@ Public Class TaskFormsTests
     End Sub
 
     <Fact>
+    Public Sub DatabaseTaskEditAndConnectionTestAgainstTheStandIn()
+        GetType(MilaRa.Handling).GetField("psAppPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(PellaNor.Mod_DB.poEx, psDir)
+        Dim oForms As New TasksForms(psDir & "Tasks.BackupDatabase.xml", Qualanix_E_TaskType.BackupDatabase)
+        poTaskFun.IsRegistered = True
+        poTaskFun.piTaskType = Qualanix_E_TaskType.BackupDatabase
+        poTaskFun.psConfigFile = psDir & "Tasks.BackupDatabase.xml"
+        File.WriteAllText(poTaskFun.psConfigFile, "<Tasks></Tasks>")
+        Dim asMessages As New List(Of String)
+        Using server As New SqlServerStandIn("sa", "s3cret")
+            AnswerDialog(Of Frm_TaskEdit)(Sub(oEdit)
+                                              Dim bd As Frm_BackupDatabase = SubForm(Of Frm_BackupDatabase)(oEdit, "oFrm_BackupDatabase")
+                                              Dim et As Frm_ExecuteTime = SubForm(Of Frm_ExecuteTime)(oEdit, "oFrm_ExecuteTime")
+                                              bd.txtTaskCode.Text = "D1"
+                                              bd.cboDB_Driver.Text = "SqlClient"
+                                              bd.cboDB_NTAuthentication.SelectedIndex = 0
+                                              bd.txtDB_ServerName.Text = "127.0.0.1"
+                                              bd.txtDB_ServerPort.Text = server.Port.ToString
+                                              bd.txtDB_DatabaseName.Text = "sales"
+                                              bd.txtDB_UID.Text = "sa"
+                                              bd.txtDB_PWD.Text = "s3cret"
+                                              bd.txtDB_ConnectionTimeout.Text = "5"
+                                              bd.txtBak_BackupPath.Text = psDir
+                                              For Each oList As ZalreNex.CheckedListBoxEx In {et.chklistYears, et.chklistMonths, et.chklistDays, et.chklistHours, et.chklistMinutes, et.chklistSeconds}
+                                                  oList.SetItemChecked(0, True)
+                                              Next
+                                              AnswerMessageBox(Sub(sTested)
+                                                                   asMessages.Add(sTested)
+                                                                   AnswerMessageBox(Sub(sSaved)
+                                                                                        asMessages.Add(sSaved)
+                                                                                        oEdit.Close()
+                                                                                    End Sub)
+                                                                   oEdit.btnSave.PerformClick()
+                                                               End Sub)
+                                              bd.btnTest.PerformClick()
+                                          End Sub)
+            ShowTaskEditForm(New Frm_TaskEdit, "")
+        End Using
+        Assert.Equal("数据库连接测试成功！" & vbCrLf & vbCrLf & "数据库版本：15.00.2000", asMessages(0))
+        Assert.Equal("保存成功！", asMessages(1))
+        Dim t As Qualanix_S_BackupDatabase = poTaskFun.GetTaskInfo("D1").bdTask
+        Assert.Equal({"127.0.0.1", "s3cret", psDir}, {t.sDB_ServerName, t.sDB_PWD, t.sBak_BackupPath})
+        Assert.DoesNotContain("s3cret", File.ReadAllText(poTaskFun.psConfigFile))
+    End Sub
+
+    <Fact>
     Public Sub LogTabListsShowsAndDeletesLogFiles()
         Directory.CreateDirectory(psLogPath)
         File.WriteAllText(psLogPath & "/QualanixEvent_Tasks_20261201.Log", "事件内容: 任务启动")
