@@ -23,11 +23,12 @@ Public Class MsSQLTests
         Directory.Delete(psDir, True)
     End Sub
 
-    ''' <summary>A db.config that reaches the stand-in.</summary>
-    Private Function Config(Optional ByVal sPassword As String = "s3cret") As String
+    ''' <summary>A db.config that reaches the stand-in (or, through ODBC, the data source PellaNorTest that .ci/run sets up).</summary>
+    Private Function Config(Optional ByVal sPassword As String = "s3cret", Optional ByVal bOdbc As Boolean = False) As String
         Dim sFile As String = psDir & "db.config"
-        File.WriteAllText(sFile, "<DB><Driver>SqlClient</Driver><ServerName>127.0.0.1</ServerName><ServerPort>" & poServer.Port & "</ServerPort>" &
-                          "<DatabaseName>sales</DatabaseName><UID>sa</UID><PWD></PWD><ConnectionTimeout>5</ConnectionTimeout><NTAuthentication>0</NTAuthentication></DB>")
+        File.WriteAllText(sFile, If(bOdbc, "<DB><Driver>ODBC</Driver><ServerName>PellaNorTest</ServerName><ServerPort>0</ServerPort><UID>tester</UID>",
+                                    "<DB><Driver>SqlClient</Driver><ServerName>127.0.0.1</ServerName><ServerPort>" & poServer.Port & "</ServerPort><UID>sa</UID>") &
+                          "<DatabaseName>sales</DatabaseName><PWD></PWD><ConnectionTimeout>5</ConnectionTimeout><NTAuthentication>0</NTAuthentication></DB>")
         Dim m As New MsSQL(sFile, False, False)
         Mod_DB.psDB_PWD = sPassword
         Mod_DB.SaveConfigA(False)
@@ -78,6 +79,30 @@ Public Class MsSQLTests
         Using r As SqlClient.SqlDataReader = m.ExecuteQuery(m.ConnectionSqlClient, "select name from sys.configurations where name='xp_cmdshell'")
             Assert.True(r.Read())
             Assert.Equal("xp_cmdshell", r.GetString(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QueryHelpersOnOdbcAgainstMariaDB()
+        Dim m As New MsSQL(Config("pw", True), True, False)
+        Assert.True(m.ConnStatus)
+        Assert.StartsWith("10.", m.GetDatabaseVersion(m.ConnectionOdbc))
+        Assert.True(m.ExecuteNonQuery(m.ConnectionOdbc, "create or replace table orders (id int primary key, item varchar(20))"))
+        Assert.True(m.ExecuteNonQuery(m.ConnectionOdbc, "insert into orders values (1, 'pen'), (2, 'ink'), (3, 'pad')"))
+        Assert.False(m.ExecuteNonQuery(m.ConnectionOdbc, "insert into orders values (1, 'again')", False))
+        Assert.Equal("3", m.ExecuteScalar(m.ConnectionOdbc, "select count(*) from orders"))
+        Dim dt As New DataTable
+        Assert.True(m.DataTableFill(m.ConnectionOdbc, dt, "select * from orders order by id", 1, 2))
+        Assert.Equal({"ink", "pad"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("item").ToString).ToArray)
+        Dim ds As New DataSet
+        Assert.True(m.DataSetFill(m.ConnectionOdbc, ds, "select item from orders", , , "o"))
+        Assert.Equal(3, ds.Tables("o").Rows.Count)
+        Dim da As New Odbc.OdbcDataAdapter
+        Assert.True(m.CreateDataAdapter(m.ConnectionOdbc, da, "update orders set item = 'pencil' where id = 1"))
+        Assert.NotNull(da.UpdateCommand)
+        Using r As Odbc.OdbcDataReader = m.ExecuteQuery(m.ConnectionOdbc, "select item from orders where id = 2")
+            Assert.True(r.Read())
+            Assert.Equal("ink", r.GetString(0))
         End Using
     End Sub
 
