@@ -15,7 +15,8 @@ Public Class SqlServerStandIn
         l.Stop()
         Dim sExe As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(SqlServerStandIn).Assembly.CodeBase).LocalPath), "../../../../stubs/SqlServer/bin/Debug/SqlServer.exe")
         poProcess = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ " & Port & " " & sUser & " " & sPassword) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        poProcess.StandardOutput.ReadLine() ' "listening on ..."
+        Dim sFirst As String = poProcess.StandardOutput.ReadLine()
+        If sFirst Is Nothing OrElse Not sFirst.StartsWith("listening") Then Throw New InvalidOperationException("the SQL Server stand-in did not start on port " & Port)
         Dim t As New Threading.Thread(Sub()
                                           Do
                                               Dim sLine As String = poProcess.StandardOutput.ReadLine()
