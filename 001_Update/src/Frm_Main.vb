@@ -67,13 +67,15 @@ Public Class Frm_Main
             If psAutoUpdate = "YES" Then
                 '是否隐藏主界面
                 If psHideForm = "NO" Then
-                    ShowInTaskbar = True
                     Me.Show()
+                    ShowInTaskbar = True
                     WindowState = FormWindowState.Normal
                 End If
             Else
-                ShowInTaskbar = True
+                ' Shown before ShowInTaskbar changes: Mono recreates the window for it, and a hidden
+                ' window recreated so stays unmapped.
                 Me.Show()
+                ShowInTaskbar = True
                 WindowState = FormWindowState.Normal
             End If
 
