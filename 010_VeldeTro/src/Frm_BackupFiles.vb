@@ -281,7 +281,7 @@ Friend Class Frm_BackupFiles
         '***************************************************************
         If Me.rbtnSrcLocal.Checked = True Then
             ' Disabling the panel keeps the share values. GetInformation still saves them even
-            ' when the media is Localhost.
+            ' when the media is Local.
             Me.tlpSrcShare.Enabled = False
         Else
             Me.tlpSrcShare.Enabled = True
