@@ -168,6 +168,35 @@ Public Class UpdaterTests
         Assert.Equal("1.0.1", Xml.Linq.XDocument.Load(psDir & "Update.cfg").Root.Element("Update").Element("Version").Value)
     End Sub
 
+    ''' <summary>First install: the install path is chosen through the folder dialog, and the files go there.</summary>
+    <Fact>
+    Public Sub FirstInstallIntoTheChosenFolder()
+        WriteConfig()
+        Serve(UpdateConfig("1.0.2", "<DownLoadUrl>" & poServer.BaseUrl & "files/</DownLoadUrl>"))
+        poServer.Files("/files/b.txt") = Text.Encoding.UTF8.GetBytes("new b")
+        Directory.CreateDirectory(psDir & "target")
+        Run(Sub(f)
+                ' Mono's folder dialog is a form of its own: choose the folder in it and press OK
+                Dim oTimer As New Timer With {.Interval = 200}
+                AddHandler oTimer.Tick, Sub()
+                                            Dim oDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Text = "Browse For Folder")
+                                            If oDialog Is Nothing Then Return
+                                            oTimer.Stop()
+                                            Dim oTree As Control = oDialog.Controls.OfType(Of TreeView).First
+                                            Dim oFBD As Object = oTree.GetType.GetField("parentDialog", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oTree)
+                                            GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oFBD, psDir & "target")
+                                            oDialog.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                        End Sub
+                oTimer.Start()
+                GetType(Frm_Main).GetMethod("btnInstallPath_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+                Assert.Equal(psDir & "target", f.txtInstallPath.Text)
+                ClickUpdate(f)
+                Assert.Equal("软件更新成功！", f.lblStatus.Text)
+            End Sub)
+        Assert.Equal("new b", File.ReadAllText(psDir & "target/b.txt"))
+        Assert.Equal("1.0.2", Xml.Linq.XDocument.Load(psDir & "Update.cfg").Root.Element("Update").Element("Version").Value)
+    End Sub
+
     ''' <summary>Update.exe started as its users start it, in automatic mode with a hidden window.</summary>
     <Fact>
     Public Sub AutomaticModeUpdatesWithoutAClickAndCloses()
