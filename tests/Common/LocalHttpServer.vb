@@ -15,12 +15,17 @@ Public Class LocalHttpServer
     Private ReadOnly poListener As New HttpListener
     Private ReadOnly poThread As Thread
 
-    Public Sub New()
+    ''' <summary>A port on 127.0.0.1 that nothing listens on now.</summary>
+    Public Shared Function FreePort() As Integer
         Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Dim iPort As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
-        BaseUrl = "http://127.0.0.1:" & iPort & "/"
+        Return iPort
+    End Function
+
+    Public Sub New()
+        BaseUrl = "http://127.0.0.1:" & FreePort() & "/"
         poListener.Prefixes.Add(BaseUrl)
         poListener.Start()
         poThread = New Thread(AddressOf Serve) With {.IsBackground = True}

@@ -9,10 +9,7 @@ Public Class SqlServerStandIn
     Private ReadOnly poProcess As Process
 
     Public Sub New(ByVal sUser As String, ByVal sPassword As String)
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Port = LocalHttpServer.FreePort()
         Dim sExe As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(SqlServerStandIn).Assembly.CodeBase).LocalPath), "../../../../stubs/SqlServer/bin/Debug/SqlServer.exe")
         poProcess = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ " & Port & " " & sUser & " " & sPassword) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim sFirst As String = poProcess.StandardOutput.ReadLine()
