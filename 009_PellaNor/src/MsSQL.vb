@@ -642,7 +642,6 @@ Partial Public Class MsSQL
                 Case Else
                     CreateDataAdapter = False
             End Select
-            oCmd.Dispose()
         Catch oExp As Exception
             poEx.Show(oExp, "CreateDataAdapter:SqlClient", "创建数据适配器时出错.", sSQL, bShowException, True)
             CreateDataAdapter = False
@@ -666,7 +665,6 @@ Partial Public Class MsSQL
                 Case Else
                     CreateDataAdapter = False
             End Select
-            oCmd.Dispose()
         Catch oExp As Exception
             poEx.Show(oExp, "CreateDataAdapter:OleDb", "创建数据适配器时出错.", sSQL, bShowException, True)
             CreateDataAdapter = False
@@ -690,7 +688,6 @@ Partial Public Class MsSQL
                 Case Else
                     CreateDataAdapter = False
             End Select
-            oCmd.Dispose()
         Catch oExp As Exception
             CreateDataAdapter = False
             poEx.Show(oExp, "CreateDataAdapter:Odbc", "创建数据适配器时出错.", sSQL, bShowException, True)

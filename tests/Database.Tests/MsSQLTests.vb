@@ -97,9 +97,15 @@ Public Class MsSQLTests
         Dim ds As New DataSet
         Assert.True(m.DataSetFill(m.ConnectionOdbc, ds, "select item from orders", , , "o"))
         Assert.Equal(3, ds.Tables("o").Rows.Count)
+        ' adapters made by CreateDataAdapter are used as they come: the SELECT fills, the UPDATE changes a row
         Dim da As New Odbc.OdbcDataAdapter
+        Assert.True(m.CreateDataAdapter(m.ConnectionOdbc, da, "select id, item from orders order by id"))
         Assert.True(m.CreateDataAdapter(m.ConnectionOdbc, da, "update orders set item = 'pencil' where id = 1"))
-        Assert.NotNull(da.UpdateCommand)
+        Dim oTable As New DataTable
+        Assert.Equal(3, da.Fill(oTable))
+        oTable.Rows(0)("item") = "changed"
+        Assert.Equal(1, da.Update(oTable))
+        Assert.Equal("pencil", m.ExecuteScalar(m.ConnectionOdbc, "select item from orders where id = 1"))
         Using r As Odbc.OdbcDataReader = m.ExecuteQuery(m.ConnectionOdbc, "select item from orders where id = 2")
             Assert.True(r.Read())
             Assert.Equal("ink", r.GetString(0))
