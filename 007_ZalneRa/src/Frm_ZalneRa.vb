@@ -46,10 +46,11 @@ Public Class Frm_ZalneRa
             ' otherwise Add throws.
             Me.oForm.TopLevel = False
             Me.oForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
-            Me.oForm.Visible = True
             Me.tlpTaskForm.Controls.Add(Me.oForm, 0, 0)
             ' Controls(0) is oForm, the only control put in tlpTaskForm.
             Me.tlpTaskForm.Controls(0).Dock = Windows.Forms.DockStyle.Fill
+            ' Made visible once added: Mono raises its Shown here, and a list closed there then leaves this window.
+            Me.oForm.Visible = True
         Catch ex As Exception
 
         End Try

@@ -48,13 +48,15 @@ Public Class TaskFormsTests
         Return f.lvTask.Items.Cast(Of ListViewItem).Select(Function(x) x.SubItems(i).Text).ToArray
     End Function
 
-    ''' <summary>ZalneRa.exe started as its users start it: unregistered, it closes at once.</summary>
+    ''' <summary>ZalneRa.exe started as its users start it: unregistered, it closes at once and cleanly.</summary>
     <Fact>
     Public Sub TrayProgramClosesAtOnceWhileNotRegistered()
         Dim sBin As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(TaskFormsTests).Assembly.CodeBase).LocalPath), "../../../../007_ZalneRa/src/bin/Debug")
         Using p As Process = Process.Start(New ProcessStartInfo("mono", "ZalneRa.exe") With {.WorkingDirectory = sBin, .UseShellExecute = False, .RedirectStandardError = True})
-            p.StandardError.ReadToEnd()
+            Dim sErrors As String = p.StandardError.ReadToEnd()
             Assert.True(p.WaitForExit(30000), "ZalneRa.exe stayed open")
+            Assert.DoesNotContain("Exception", sErrors)
+            Assert.Equal(0, p.ExitCode)
         End Using
     End Sub
 
