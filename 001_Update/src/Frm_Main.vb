@@ -54,6 +54,10 @@ Public Class Frm_Main
 
     '检测是否有新版本
     Private Sub Frm_Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Mono raises Load again when it shows the window it recreated for ShowInTaskbar: the work is done once.
+        Static bLoaded As Boolean
+        If bLoaded Then Exit Sub
+        bLoaded = True
         Try
             '最小化窗体，在任务栏不显示
             WindowState = FormWindowState.Minimized
@@ -67,15 +71,13 @@ Public Class Frm_Main
             If psAutoUpdate = "YES" Then
                 '是否隐藏主界面
                 If psHideForm = "NO" Then
-                    Me.Show()
                     ShowInTaskbar = True
+                    Me.Show()
                     WindowState = FormWindowState.Normal
                 End If
             Else
-                ' Shown before ShowInTaskbar changes: Mono recreates the window for it, and a hidden
-                ' window recreated so stays unmapped.
-                Me.Show()
                 ShowInTaskbar = True
+                Me.Show()
                 WindowState = FormWindowState.Normal
             End If
 
@@ -298,7 +300,7 @@ Public Class Frm_Main
             '读取新版配置文件中配置的下载URL
             psCfg = GetXmlElement(psNewUpdateConfigFile, "/Config/Update/DownLoadUrl", "", False)
             If Not psCfg = "" Then
-                psDownLoadUrl = psCfg.ToUpper
+                psDownLoadUrl = psCfg
             End If
             If Not File.Exists(psOldUpdateConfigFile) Then
                 btnUpdate.Text = "安  装"

@@ -3,13 +3,13 @@ Imports System.Threading
 
 ''' <summary>
 ''' A small HTTP server on 127.0.0.1 (a free port) for tests: answers GET with the file registered
-''' under the path (matched case-insensitively, as a Windows web server does), 404 otherwise, and keeps
-''' every request it received with its body.
+''' under the path (matched exactly, case included), 404 otherwise, and keeps every request it received
+''' with its body.
 ''' </summary>
 Public Class LocalHttpServer
     Implements IDisposable
 
-    Public ReadOnly Files As New Dictionary(Of String, Byte())(StringComparer.OrdinalIgnoreCase)
+    Public ReadOnly Files As New Dictionary(Of String, Byte())
     Public ReadOnly Requests As New List(Of String)
     Public ReadOnly BaseUrl As String
     Private ReadOnly poListener As New HttpListener

@@ -50,24 +50,16 @@ Public Class UpdaterTests
         poServer.Files("/files/a.txt") = Text.Encoding.UTF8.GetBytes("new a")
     End Sub
 
-    ''' <summary>
-    ''' Frm_Main's start (what its Load does once the window is up): Initialization, then CheckVersion. Mono
-    ''' recreates the window when Load changes ShowInTaskbar, so Load itself runs in the process test below.
-    ''' </summary>
+    ''' <summary>Frm_Main shown as the program shows it: its own Load reads the configs and checks the version.</summary>
     Private Shared Sub Run(ByVal aSteps As Action(Of Frm_Main))
         Using f As New Frm_Main
-            If CallPrivate(f, "Initialization") Then CallPrivate(f, "CheckVersion")
+            f.Show()
             aSteps(f)
         End Using
     End Sub
 
-    Private Shared Function CallPrivate(ByVal f As Frm_Main, ByVal sName As String) As Object
-        Return GetType(Frm_Main).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {})
-    End Function
-
-    ''' <summary>What the update button does.</summary>
     Private Shared Sub ClickUpdate(ByVal f As Frm_Main)
-        CallPrivate(f, "Upgrade")
+        f.btnUpdate.PerformClick()
     End Sub
 
     Private Sub WaitFor(ByVal sFile As String)
@@ -116,6 +108,9 @@ Public Class UpdaterTests
             Assert.Equal("软件未安装，是否在线安装新版（1.0.2）?", f.lblStatus.Text)
             Assert.Equal("安  装", f.btnUpdate.Text)
             Assert.Equal(2, f.lvUpdateList.Items.Count)
+            ' the install path can be chosen: its label and browse button have windows of their own
+            Assert.True(f.lblInstallPath.Visible AndAlso f.lblInstallPath.IsHandleCreated)
+            Assert.True(f.btnInstallPath.Visible AndAlso f.btnInstallPath.IsHandleCreated)
             End Sub)
     End Sub
 
@@ -188,7 +183,7 @@ Public Class UpdaterTests
                                             oDialog.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                                         End Sub
                 oTimer.Start()
-                GetType(Frm_Main).GetMethod("btnInstallPath_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+                f.btnInstallPath.PerformClick()
                 Assert.Equal(psDir & "target", f.txtInstallPath.Text)
                 ClickUpdate(f)
                 Assert.Equal("软件更新成功！", f.lblStatus.Text)
