@@ -79,6 +79,9 @@ Module Mod_DB
         End Select
       ElseIf sConfigFile.IndexOf(":") > 0 And sConfigFile.IndexOf("\") > 0 Then
         sFile = poEx.FmtPath(sConfigFile, "\\", False)
+      ElseIf sConfigFile.StartsWith("\\") Then
+        ' A network path (\\server\share\...) is returned unchanged.
+        sFile = sConfigFile
       ElseIf sConfigFile.IndexOf(":") < 0 And sConfigFile.IndexOf("\") >= 0 Then
         ' A relative path with backslashes is resolved under the application folder.
         sFile = poEx.FmtPath(poEx.AppPath & "\" & sConfigFile, "\\", False)
@@ -133,7 +136,7 @@ Module Mod_DB
       End If
       ' Built after all fields are loaded, because GetConnectionStringA fills empty arguments from
       ' these module fields.
-      psConnectionString = GetConnectionStringA
+      psConnectionString = GetConnectionStringA(sDB_ConnectionTimeout:=psDB_ConnectionTimeout, bDB_NTAuthentication:=pbDB_NTAuthentication)
     Catch oEx As Exception
       poEx.Show(oEx, System.Reflection.MethodBase.GetCurrentMethod().Name, "获取数据库配置信息时出错.", "", True, True)
     End Try

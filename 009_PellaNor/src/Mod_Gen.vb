@@ -141,7 +141,7 @@ Module Mod_Gen
             If xmlRoot Is Nothing Then Return False
 
             xmlNode = xmlDoc.CreateElement(sElementName)
-            xmlNode.InnerXml = sValue
+            xmlNode.InnerText = sValue
             xmlRoot.AppendChild(xmlNode)
 
             xmlDoc.Save(sXmlFile)

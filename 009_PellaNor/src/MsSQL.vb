@@ -111,7 +111,7 @@ Partial Public Class MsSQL
                             End If
                             ' The connection string is rebuilt after the form may have changed
                             ' settings. One more open is tried even when the form was not shown.
-                            psConnectionString = GetConnectionStringA("", "", "0", "", "", "", "0", False)
+                            psConnectionString = GetConnectionStringA("", "", "0", "", "", "", psDB_ConnectionTimeout, pbDB_NTAuthentication)
                             OpenDB()
                     End Select
                 End If
@@ -154,7 +154,7 @@ Partial Public Class MsSQL
             ' connection string is built.
             If bSaveConfig Then SaveConfigA(False)
             '-- 获取连接字符串
-            psConnectionString = GetConnectionStringA("", "", "0", "", "", "", "0", False)
+            psConnectionString = GetConnectionStringA("", "", "0", "", "", "", psDB_ConnectionTimeout, pbDB_NTAuthentication)
             '-- 打开数据库连接 -----------------------------------------------------------------------
             If bOpenDB Then
                 OpenDB()
@@ -167,7 +167,7 @@ Partial Public Class MsSQL
                             If bShowConfigForm Then
                                 ShowConfigForm()
                             End If
-                            psConnectionString = GetConnectionStringA("", "", "0", "", "", "", "0", False)
+                            psConnectionString = GetConnectionStringA("", "", "0", "", "", "", psDB_ConnectionTimeout, pbDB_NTAuthentication)
                             OpenDB()
                     End Select
                 End If
@@ -1327,8 +1327,8 @@ Partial Public Class MsSQL
                     oProcess.WaitForExit()
                     If Not oProcess.HasExited Then
                         oProcess.Kill()
-                        oProcess.Close()
                     End If
+                    oProcess.Close()
                 Catch oExp As Exception
                     oProcess.Close()
                     oProcess.Dispose()
