@@ -289,12 +289,12 @@ Public Class Frm_Main
                 If Not Directory.Exists(psInstallPath) Then
                     Try
                         Directory.CreateDirectory(psInstallPath)
-                        txtInstallPath.Text = psInstallPath
                     Catch ex As Exception
                         lblStatus.Text = "不能建立安装路径：" & psInstallPath & "，升级中断。"
                         Return False
                     End Try
                 End If
+                txtInstallPath.Text = psInstallPath
             End If
 
             '读取新版配置文件中配置的下载URL
@@ -445,11 +445,11 @@ Public Class Frm_Main
                             psNodeName = xrReader.Name
                             Select Case psNodeName
                                 Case "File"
-                                    psSourceFile = xrReader.GetAttribute("Url").ToString
-                                    psNewVer = xrReader.GetAttribute("Ver").ToString
-                                    psUpdateDate = xrReader.GetAttribute("Date").ToString
-                                    psToPath = xrReader.GetAttribute("SavePath").ToString
-                                    psDestinationFile = xrReader.GetAttribute("SaveName").ToString
+                                    psSourceFile = xrReader.GetAttribute("Url") & ""
+                                    psNewVer = xrReader.GetAttribute("Ver") & ""
+                                    psUpdateDate = xrReader.GetAttribute("Date") & ""
+                                    psToPath = xrReader.GetAttribute("SavePath") & ""
+                                    psDestinationFile = xrReader.GetAttribute("SaveName") & ""
                                     If pbFirstInstall Then
                                         psOldVer = ""
                                     Else
@@ -651,12 +651,14 @@ Public Class Frm_Main
 
             If Not psUIModel = "DETAILS" Then
                 ProgressBar1.Minimum = 0
-                ProgressBar1.Maximum = CInt(liFileLength)
+                ProgressBar1.Maximum = CInt(Math.Max(liFileLength, 0))
                 ProgressBar1.Value = 0
             End If
             liDwonLoad = 0
             Do While liRead > 0
                 liDwonLoad = liRead + liDwonLoad
+                '未给出数据长度(-1)时，以已读出的长度为准
+                If liFileLength < liDwonLoad Then liFileLength = liDwonLoad : ProgressBar1.Maximum = CInt(liFileLength)
                 hsLocalStream.Write(alBytes, 0, liRead)
                 '读取剩余数据
                 liRead = hsStream.Read(alBytes, 0, alBytes.Length)

@@ -71,7 +71,7 @@ Friend Class Handling
                 sMsg = sMsg & "错误提示: " & sErrorString & vbNewLine
                 sMsg = sMsg & "错误对象: " & oEx.Source & vbNewLine
                 sMsg = sMsg & "错误详情: " & oEx.Message.ToString.Trim & vbNewLine
-                sMsg = sMsg & "堆栈路径: " & oEx.StackTrace.ToString.Trim & vbNewLine
+                sMsg = sMsg & "堆栈路径: " & (oEx.StackTrace & "").Trim & vbNewLine
                 sMsg = sMsg & "错误备注: " & sMemo & vbNewLine
 
                 MessageBox.Show(sMsg, psTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -111,7 +111,7 @@ Friend Class Handling
             sLogString = sLogString & "错误提示: " & sErrorString & vbNewLine
             sLogString = sLogString & "错误对象: " & oEx.Source & vbNewLine
             sLogString = sLogString & "错误详情: " & oEx.Message.ToString.Trim & vbNewLine
-            sLogString = sLogString & "堆栈路径: " & oEx.StackTrace.ToString.Trim & vbNewLine
+            sLogString = sLogString & "堆栈路径: " & (oEx.StackTrace & "").Trim & vbNewLine
             sLogString = sLogString & "错误备注: " & sMemo & vbNewLine
 
             ' sLogString already ends with a newline, so WriteLine leaves a blank line between
@@ -133,7 +133,7 @@ Friend Class Handling
 
             ' Tries to create the Log folder quietly. If it cannot be used, the log goes directly
             ' into the program folder.
-            If FolderExist(sPath, True, False) = False Then
+            If FolderExist(sPath, True, False, False) = False Then
                 sPath = AppPath()
             End If
 
@@ -322,11 +322,12 @@ Friend Class Handling
             sPath = sPath.Replace("/", "\")
 
             ' A single Replace pass is not enough. "\\\\" becomes "\\" after one pass, so the loop
-            ' runs until no double remains. A leading "\\" of a network path also becomes a single
-            ' "\".
+            ' runs until no double remains. A leading "\\" of a network path is kept.
+            Dim sHead As String = If(sPath.StartsWith("\\"), "\", "")
             Do While sPath.IndexOf("\\") >= 0
                 sPath = sPath.Replace("\\", "\")
             Loop
+            sPath = sHead & sPath
 
             ' The link sign is applied last, so a "/" link sign produces forward slashes that are
             ' not collapsed again.
@@ -376,7 +377,7 @@ Friend Class Handling
     '         bCreate(是否创建不存在的文件夹)
     '         bShowException(是否显示异常错误信息)
 
-    Public Function FolderExist(ByVal sPath As String, Optional ByVal bCreate As Boolean = False, Optional ByVal bShowException As Boolean = True) As Boolean
+    Public Function FolderExist(ByVal sPath As String, Optional ByVal bCreate As Boolean = False, Optional ByVal bShowException As Boolean = True, Optional ByVal bSave As Boolean = True) As Boolean
         Try
             '不能含有任何通配符
             If Me.IsIncludeAnyChars(sPath, "*?<>|""") Then
@@ -395,7 +396,7 @@ Friend Class Handling
                     IO.Directory.CreateDirectory(sPath)
                     Return True
                 Catch ex As Exception
-                    Show(ex, System.Reflection.MethodBase.GetCurrentMethod().Name, "您所在的用户没有权限创建文件夹或其它错误导至不能创建文件夹", , bShowException)
+                    Show(ex, System.Reflection.MethodBase.GetCurrentMethod().Name, "您所在的用户没有权限创建文件夹或其它错误导至不能创建文件夹", , bShowException, bSave)
                     Return False
                 End Try
             Else
@@ -403,7 +404,7 @@ Friend Class Handling
             End If
 
         Catch ex As Exception
-            Show(ex, System.Reflection.MethodBase.GetCurrentMethod().Name, "检测文件夹是否存在时出错", , bShowException)
+            Show(ex, System.Reflection.MethodBase.GetCurrentMethod().Name, "检测文件夹是否存在时出错", , bShowException, bSave)
             Return False
 
         End Try

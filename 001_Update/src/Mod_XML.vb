@@ -85,9 +85,7 @@ Module Mod_XML
 
             Dim ChildNode As XmlNode = xmlDoc.CreateElement(sElementName)
 
-            ' InnerXml parses sValue as markup. "<b>1</b>" becomes a nested element, and a bare
-            ' "<" or "&" makes the call throw, so the function returns False.
-            ChildNode.InnerXml = sValue
+            ChildNode.InnerText = sValue
 
             node.AppendChild(ChildNode)
 
@@ -210,8 +208,6 @@ Module Mod_XML
             Dim subNode As XmlNode = node.SelectSingleNode(sElementName)
 
             If subNode Is Nothing And bCreate = True Then
-                ' On creation the value goes through InnerXml in CreateXmlElement, so markup in
-                ' sValue is parsed. On update (InnerText below) the same text is escaped.
                 ' CreateXmlElement reloads the file, so this unsaved xmlDoc is dropped.
                 SetXmlElement = CreateXmlElement(sXmlFile, sXPath, sElementName, sValue, bShowException)
                 Exit Function

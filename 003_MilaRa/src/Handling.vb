@@ -205,9 +205,8 @@ Public Class Handling
                         s = s & "错误对象: " & oEx.Source & vbCrLf
                         s = s & "错误详情: " & oEx.Message.ToString().Trim() & vbCrLf
                         ' An exception object that was created but never thrown has no stack
-                        ' trace, so this line throws and the catch below shows its own message
-                        ' instead of the box.
-                        s = s & "堆栈路径: " & oEx.StackTrace.ToString().Trim() & vbCrLf
+                        ' trace; the line is then left empty.
+                        s = s & "堆栈路径: " & (oEx.StackTrace & "").Trim() & vbCrLf
                         s = s & "错误备注: " & sMemo & vbCrLf
                         MessageBox.Show(s, psTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Select
@@ -246,9 +245,8 @@ Public Class Handling
             s = s & "错误提示: " & sErrorString & vbCrLf
             s = s & "错误对象: " & oEx.Source & vbCrLf
             s = s & "错误详情: " & oEx.Message.ToString().Trim() & vbCrLf
-            ' For an exception that was never thrown this line throws as well, the catch swallows
-            ' it, and no record is written.
-            s = s & "堆栈路径: " & oEx.StackTrace.ToString().Trim() & vbCrLf
+            ' For an exception that was never thrown the stack line is left empty.
+            s = s & "堆栈路径: " & (oEx.StackTrace & "").Trim() & vbCrLf
             s = s & "错误备注: " & sMemo & vbCrLf
             ' WriteLine after the record's trailing vbCrLf leaves a blank line between records.
             sw.WriteLine(s)
@@ -271,18 +269,18 @@ Public Class Handling
             Select Case psModel.ToUpper
                 Case "BS", "B/S", "WEB" '部署到服务器上时
                     ' On the web the log goes under App_Data\Log\, which is created when missing.
-                    ' FolderExist is called with bShowException False, so a failed create shows
-                    ' nothing.
+                    ' FolderExist is called with bShowException and bSave False, so a failed create
+                    ' shows nothing and is not logged (logging it would come back here).
                     sLogPath = AppPath() & "App_Data\Log\" '检测是否有此文件夹
-                    If Not FolderExist(sLogPath, True, False) Then
+                    If Not FolderExist(sLogPath, True, False, False) Then
                         sLogPath = AppPath() & "App_Data\"
-                        If Not FolderExist(sLogPath, True, False) Then sLogPath = AppPath() & "App_Data\"
+                        If Not FolderExist(sLogPath, True, False, False) Then sLogPath = AppPath() & "App_Data\"
                     End If
                 Case Else '部署到客户端的时候
                     ' On the desktop the log goes to a Log\ folder next to the executable, created
                     ' when missing. If that fails, the application folder itself is used.
                     sLogPath = AppPath() & "Log\" '检测是否有此文件夹
-                    If Not FolderExist(sLogPath, True, False) Then sLogPath = AppPath()
+                    If Not FolderExist(sLogPath, True, False, False) Then sLogPath = AppPath()
             End Select
 
             ' There is one file per class name per day. Class "Ex" on 2014-05-22 gives
@@ -446,9 +444,12 @@ Public Class Handling
     Public Function FmtPath(ByVal sPath As String, Optional ByVal sLinkSign As String = "\", Optional ByVal bShowException As Boolean = False) As String
         Try
             sPath = sPath.Replace("/", "\")
+            ' A leading "\\" of a network path is kept.
+            Dim sHead As String = If(sPath.StartsWith("\\"), "\", "")
             Do While sPath.IndexOf("\\") >= 0
                 sPath = sPath.Replace("\\", "\")
             Loop
+            sPath = sHead & sPath
             ' Separators become sLinkSign only after collapsing, so passing "/" gives "C:/a/b/c".
             ' A path with no drive letter (Unix) keeps "/", since a leading "\\" would make it a network path.
             If IO.Path.DirectorySeparatorChar = "/"c Then sLinkSign = "/"
@@ -489,7 +490,7 @@ Public Class Handling
     '日期：2013 - 08 - 14
     '版本：1;Create File
     '版本2：修订- 检测为真时，直接return结束函数
-    Public Function FolderExist(ByVal sPath As String, Optional ByVal bCreate As Boolean = False, Optional ByVal bShowException As Boolean = True) As Boolean
+    Public Function FolderExist(ByVal sPath As String, Optional ByVal bCreate As Boolean = False, Optional ByVal bShowException As Boolean = True, Optional ByVal bSave As Boolean = True) As Boolean
         ' Unlike the other helpers, errors are shown by default. With bCreate True a missing
         ' folder is created along with any missing parents, and True is returned.
         Try
@@ -506,7 +507,7 @@ Public Class Handling
                         System.IO.Directory.CreateDirectory(sPath)
                         Return True
                     Catch ex As Exception
-                        Show(ex, MethodBase.GetCurrentMethod().Name, "您所在的用户没有权限创建文件夹或其它错误导至不能创建文件夹", "", bShowException, True)
+                        Show(ex, MethodBase.GetCurrentMethod().Name, "您所在的用户没有权限创建文件夹或其它错误导至不能创建文件夹", "", bShowException, bSave)
                         Return False
                     End Try
                 Else
@@ -514,7 +515,7 @@ Public Class Handling
                 End If
             End If
         Catch ex As Exception
-            Show(ex, MethodBase.GetCurrentMethod().Name, "检测文件夹是否存在时出错", "", bShowException, True)
+            Show(ex, MethodBase.GetCurrentMethod().Name, "检测文件夹是否存在时出错", "", bShowException, bSave)
             Return False
         End Try
     End Function

@@ -12,6 +12,8 @@ Public Class LocalHttpServer
     Public ReadOnly Files As New Dictionary(Of String, Byte())
     Public ReadOnly Requests As New List(Of String)
     Public ReadOnly BaseUrl As String
+    ''' <summary>Answer without a content length, in chunks.</summary>
+    Public Chunked As Boolean
     Private ReadOnly poListener As New HttpListener
     Private ReadOnly poThread As Thread
 
@@ -46,7 +48,7 @@ Public Class LocalHttpServer
             End SyncLock
             Dim abData As Byte() = Nothing
             If Files.TryGetValue(c.Request.Url.AbsolutePath, abData) Then
-                c.Response.ContentLength64 = abData.Length
+                If Chunked Then c.Response.SendChunked = True Else c.Response.ContentLength64 = abData.Length
                 c.Response.OutputStream.Write(abData, 0, abData.Length)
             Else
                 c.Response.StatusCode = 404

@@ -38,11 +38,11 @@ Public Class UpdaterTests
         Process.Start("chmod", "+x " & psDir & sName).WaitForExit()
     End Sub
 
-    ''' <summary>The update config: files a.txt (ver 2) and b.txt (ver 1), the server's download folder and options.</summary>
+    ''' <summary>The update config: files a.txt (ver 2) and b.txt (ver 1, without the optional SavePath and SaveName), the server's download folder and options.</summary>
     Private Shared Function UpdateConfig(ByVal sVersion As String, ByVal sOptions As String, Optional ByVal sVerA As String = "2") As String
         Return "<Config><Update><Version>" & sVersion & "</Version>" & sOptions &
             "<Files><File Url=""a.txt"" Ver=""" & sVerA & """ Date=""2026-12-01"" SavePath="""" SaveName="""" />" &
-            "<File Url=""b.txt"" Ver=""1"" Date=""2026-11-01"" SavePath="""" SaveName="""" /></Files></Update></Config>"
+            "<File Url=""b.txt"" Ver=""1"" Date=""2026-11-01"" /></Files></Update></Config>"
     End Function
 
     Private Sub Serve(ByVal sNewConfig As String)
@@ -94,7 +94,7 @@ Public Class UpdaterTests
     <Fact>
     Public Sub StartWithEqualOrOlderServerVersionOrNoOldConfig()
         WriteConfig()
-        Serve(UpdateConfig("1.0.2", ""))
+        Serve(UpdateConfig("1.0.2", "<InstallPath>" & psDir & "</InstallPath>"))
         File.WriteAllText(psDir & "Update.cfg", UpdateConfig("1.0.2", ""))
         Run(Sub(f)
             Assert.Equal("检测完毕，未发现新版，无需升级。", f.lblStatus.Text)
@@ -111,6 +111,8 @@ Public Class UpdaterTests
             ' the install path can be chosen: its label and browse button have windows of their own
             Assert.True(f.lblInstallPath.Visible AndAlso f.lblInstallPath.IsHandleCreated)
             Assert.True(f.btnInstallPath.Visible AndAlso f.btnInstallPath.IsHandleCreated)
+            ' the configured install path exists already, and the box shows it
+            Assert.Equal(Path.GetFullPath(psDir), f.txtInstallPath.Text)
             End Sub)
     End Sub
 
@@ -139,9 +141,11 @@ Public Class UpdaterTests
         File.WriteAllText(psDir & "Update.cfg", UpdateConfig("1.0.1", "", "1"))
         File.WriteAllText(psDir & "a.txt", "old a")
         Serve(UpdateConfig("1.0.2", "<DownLoadUrl>" & poServer.BaseUrl & "files/</DownLoadUrl><InstallAfterDownload>No</InstallAfterDownload>"))
+        poServer.Chunked = True ' no content length
         Run(Sub(f)
             ClickUpdate(f)
             Assert.Equal("软件更新成功！", f.lblStatus.Text)
+            Assert.Equal(FormatPercent(1, 0), f.lvUpdateList.Items(0).SubItems(4).Text)
             Assert.Equal("安装完成", f.lvUpdateList.Items(0).SubItems(5).Text)
             End Sub)
         Assert.Equal("new a", File.ReadAllText(psDir & "a.txt"))
@@ -190,6 +194,14 @@ Public Class UpdaterTests
             End Sub)
         Assert.Equal("new b", File.ReadAllText(psDir & "target/b.txt"))
         Assert.Equal("1.0.2", Xml.Linq.XDocument.Load(psDir & "Update.cfg").Root.Element("Update").Element("Version").Value)
+    End Sub
+
+    ''' <summary>An error is logged even when the Log folder can't be made, and for an exception that was never thrown.</summary>
+    <Fact>
+    Public Sub ErrorLogWithoutALogFolderOrAStackTrace()
+        File.WriteAllText(psDir & "Log", "")
+        poEx.Show(New Exception("never thrown"), "f", "e", "", False)
+        Assert.Contains("错误详情: never thrown", File.ReadAllText(Directory.GetFiles(psDir, "Qualanix_Update_*.Log").Single))
     End Sub
 
     ''' <summary>Update.exe started as its users start it, in automatic mode with a hidden window.</summary>
