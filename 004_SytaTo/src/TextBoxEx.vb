@@ -455,6 +455,7 @@ Public Class TextBoxEx
                         strReturn = fdlg.FileName
                         If strReturn <> "" Then Me.Text = strReturn
                     End If
+                    fdlg.Dispose()
 
                 Case Qualanix_TextType.O_Folder
                     Dim fldlg As FolderBrowserDialog
@@ -474,6 +475,7 @@ Public Class TextBoxEx
                         strReturn = fldlg.SelectedPath
                         If strReturn <> "" Then Me.Text = strReturn
                     End If
+                    fldlg.Dispose()
             End Select
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod().Name, "选择文件/文件夹时出错", "", False, True)
@@ -482,9 +484,9 @@ Public Class TextBoxEx
 
     Private Sub TextBoxEx_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
-            ' Shows the required marker when the box is resized, so it appears before any
-            ' validation runs. Validated replaces or clears it later.
-            If Me.iMinLength > 0 Then
+            ' Shows the required marker on an empty box when it is resized, so it appears before
+            ' any validation runs. Validated replaces or clears it later.
+            If Me.iMinLength > 0 And Me.Text = "" Then
                 Me.epTips.SetError(Me, "必填项")
             End If
         Catch ex As Exception
@@ -801,7 +803,9 @@ Public Class TextBoxEx
                             Qualanix_TextType.N_P0, _
                             Qualanix_TextType.N_PI0, _
                             Qualanix_TextType.N_PMI0, _
-                            Qualanix_TextType.N_PMI
+                            Qualanix_TextType.N_PM, _
+                            Qualanix_TextType.N_PMI, _
+                            Qualanix_TextType.N_PM0
                             lngChar = iKeyAscii
                         Case Else
                             lngChar = 0
@@ -814,8 +818,12 @@ Public Class TextBoxEx
                     Select Case iType
                         Case Qualanix_TextType.N_N, _
                             Qualanix_TextType.N_M, _
+                            Qualanix_TextType.N_MI, _
                             Qualanix_TextType.N_M0, _
+                            Qualanix_TextType.N_MI0, _
+                            Qualanix_TextType.N_PMI0, _
                             Qualanix_TextType.N_PM, _
+                            Qualanix_TextType.N_PMI, _
                             Qualanix_TextType.N_PM0
                             lngChar = iKeyAscii
                         Case Else
@@ -831,7 +839,6 @@ Public Class TextBoxEx
                             Qualanix_TextType.N_P0, _
                             Qualanix_TextType.N_M, _
                             Qualanix_TextType.N_M0, _
-                            Qualanix_TextType.N_PMI0, _
                             Qualanix_TextType.N_PM, _
                             Qualanix_TextType.N_PM0
                             lngChar = iKeyAscii

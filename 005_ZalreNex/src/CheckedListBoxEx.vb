@@ -202,7 +202,7 @@ Public Class CheckedListBoxEx
                             ' Odd and even go by the item's text read as a number, not by its
                             ' position. An item "7" is checked here whatever its index, and text
                             ' that is not numeric is always unchecked.
-                            If Long.Parse(sTemp) Mod 2 = 1 Then
+                            If Long.Parse(sTemp) Mod 2 <> 0 Then
                                 Me.SetItemChecked(iNow, True)
                             Else
                                 Me.SetItemChecked(iNow, False)
@@ -254,13 +254,13 @@ Public Class CheckedListBoxEx
                 sItemValues = ""
                 For iNow = 0 To iMaxIndex
                     If Me.GetItemChecked(iNow) = True Then
-                        sItemValues = sItemValues & Me.Items(iNow).ToString & sItemSeparator
+                        sItemValues = sItemValues & Me.Items(iNow).ToString & Qualanix_ItemSeparator
                     End If
                 Next
                 If String.IsNullOrEmpty(sItemValues) = False Then
                     ' Every checked value was followed by a separator, so the last one is cut off.
                     ' "A;B;" becomes "A;B".
-                    sItemValues = sItemValues.Substring(0, sItemValues.Length - sItemSeparator.Length)
+                    sItemValues = sItemValues.Substring(0, sItemValues.Length - Qualanix_ItemSeparator.Length)
                     Return sItemValues
                 End If
             End If
@@ -294,9 +294,7 @@ Public Class CheckedListBoxEx
             End If
 
             If sValues.IndexOf(sSeparator) >= 0 Then
-                ' CChar keeps only the first character of the separator, so splitting uses that
-                ' character even when the separator is longer.
-                arr = sValues.Split(CChar(sSeparator))
+                arr = sValues.Split(New String() {sSeparator}, StringSplitOptions.None)
                 iTotalItem = arr.Length - 1
                 For iNowIndex = 0 To iTotalItem
                     ' Empty pieces are skipped, so "A;;B;" adds only A and B. Duplicates are added

@@ -57,10 +57,11 @@ Public Class ListBoxEx
         End Get
         Set(ByVal value As Boolean)
             Me.bEnableMenu = value
-            ' Only False touches cmsMenu. The MouseUp handler also checks bEnableMenu before it
-            ' shows the menu.
+            ' The MouseUp handler also checks bEnableMenu before it shows the menu.
             If Not Me.bEnableMenu Then
                 Me.cmsMenu.Enabled = False
+            Else
+                Me.cmsMenu.Enabled = True
             End If
         End Set
     End Property
@@ -92,7 +93,7 @@ Public Class ListBoxEx
         End Set
     End Property
 
-    <System.ComponentModel.DefaultValue("")> _
+    <System.ComponentModel.DefaultValue("请输入字符值")> _
     <System.ComponentModel.Description("当项目类型为字符串时，弹出的对话框的输入提示信息")> _
     Property Qualanix_CharsPrompt() As String
         Get
@@ -197,6 +198,7 @@ Public Class ListBoxEx
             If IsDate(frmType.psDateTime) Then
                 Me.Items.Add(frmType.psDateTime)
             End If
+            frmType.Dispose()
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "添加日期时间时出错", "", True, True)
         End Try
@@ -219,6 +221,7 @@ Public Class ListBoxEx
                     Me.Items.Add(sFilePath)
                 End If
             End If
+            fldIDlg.Dispose()
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "添加文件时出错", "", True, True)
         End Try
@@ -235,6 +238,7 @@ Public Class ListBoxEx
                     Me.Items.Add(sAssignedFolder)
                 End If
             End If
+            fldIDlg.Dispose()
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "添加文件夹时出错", "", True, True)
         End Try
@@ -274,14 +278,14 @@ Public Class ListBoxEx
                 ' The field is reset on every call so earlier results are not appended to.
                 Me.sItemValues = ""
                 For i = 0 To iCount
-                    Me.sItemValues = Me.sItemValues + Me.Items(i).ToString + Me.sItemSeparator
+                    Me.sItemValues = Me.sItemValues + Me.Items(i).ToString + Me.Qualanix_ItemSeparator
                 Next
                 If Not String.IsNullOrEmpty(Me.sItemValues) Then
                     ' The loop leaves one separator after the last item. With items "a" and "b"
                     ' and ";" the string is "a;b;", and cutting the separator's length gives
                     ' "a;b". Using its length keeps this right for separators longer than one
                     ' character.
-                    Me.sItemValues = Me.sItemValues.Substring(0, Me.sItemValues.Length - Me.sItemSeparator.Length)
+                    Me.sItemValues = Me.sItemValues.Substring(0, Me.sItemValues.Length - Me.Qualanix_ItemSeparator.Length)
                     Return Me.sItemValues
                 End If
             End If
@@ -315,7 +319,7 @@ Public Class ListBoxEx
             End If
             ' Without the separator the whole text becomes one item, whatever else it contains.
             If sValues.IndexOf(sSeparator) >= 0 Then        '存在分隔符
-                arrList = sValues.Split(sSeparator)
+                arrList = sValues.Split(New String() {sSeparator}, StringSplitOptions.None)
                 iCount = arrList.Length - 1
                 For i = 0 To iCount
                     ' Empty pieces from doubled, leading or trailing separators are skipped.

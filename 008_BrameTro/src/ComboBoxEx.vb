@@ -467,7 +467,7 @@ Public Class ComboBoxEx
                 ' Only the File and Folder types open a picker. A cancelled or empty choice leaves
                 ' Text unchanged.
                 Case Qualanix_TextType.O_File
-                    Dim oDialog As New OpenFileDialog
+                    Using oDialog As New OpenFileDialog
                     Dim sValue As String = ""
 
                     oDialog.Title = "请选择文件"
@@ -486,9 +486,10 @@ Public Class ComboBoxEx
                     Else
                         Return
                     End If
+                    End Using
 
                 Case Qualanix_TextType.O_Folder
-                    Dim oDialog As New FolderBrowserDialog
+                    Using oDialog As New FolderBrowserDialog
                     Dim sValue As String = ""
 
                     oDialog.Description = "请选择文件夹"
@@ -498,6 +499,7 @@ Public Class ComboBoxEx
                             Me.Text = sValue
                         End If
                     End If
+                    End Using
 
                 Case Else
                     Return
@@ -513,9 +515,9 @@ Public Class ComboBoxEx
     '*****************************************************************************************
     Private Sub ComboBoxEx_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Try
-            ' Required fields are marked as soon as the control is laid out, before any input.
-            ' Validated later replaces or clears this hint.
-            If iMinLength > 0 Then
+            ' An empty required field is marked as soon as the control is laid out, before any
+            ' input. Validated later replaces or clears this hint.
+            If iMinLength > 0 And Me.Text = "" Then
                 epTips.SetError(Me, "必填项")
             End If
 
@@ -819,10 +821,10 @@ Public Class ComboBoxEx
                     If sValue = "0" Then Text = ""
                     If sValue = "+0" Or sValue = "-0" Then iValue = 0
                 Case 43 ' +
-                    ' By declaration order 16, 17, 18, 19, 20, 25 and 27 are N_N, N_P, N_PI, N_P0,
-                    ' N_PI0, N_PMI0 and N_PMI.
+                    ' By declaration order 16, 17, 18, 19, 20, 25, 26, 27 and 28 are N_N, N_P, N_PI,
+                    ' N_P0, N_PI0, N_PMI0, N_PM, N_PMI and N_PM0.
                     Select Case iType
-                        Case 16, 17, 18, 19, 20, 25, 27 : iValue = iKeyAscii
+                        Case 16, 17, 18, 19, 20, 25, 26, 27, 28 : iValue = iKeyAscii
                         Case Else : iValue = 0
                     End Select
                     ' A sign is accepted only as the first character. Any existing text rejects
@@ -831,20 +833,20 @@ Public Class ComboBoxEx
                         iValue = 0
                     End If
                 Case 45 ' -
-                    ' By declaration order 16, 21, 23, 26 and 28 are N_N, N_M, N_M0, N_PM and
-                    ' N_PM0.
+                    ' By declaration order 16 and 21 to 28 are N_N, N_M, N_MI, N_M0, N_MI0, N_PMI0,
+                    ' N_PM, N_PMI and N_PM0.
                     Select Case iType
-                        Case 16, 21, 23, 26, 28 : iValue = iKeyAscii
+                        Case 16, 21, 22, 23, 24, 25, 26, 27, 28 : iValue = iKeyAscii
                         Case Else : iValue = 0
                     End Select
                     If sValue <> "" Then
                         iValue = 0
                     End If
                 Case 46 '.
-                    ' By declaration order 16, 17, 19, 21, 23, 25, 26 and 28 are N_N, N_P, N_P0,
-                    ' N_M, N_M0, N_PMI0, N_PM and N_PM0.
+                    ' By declaration order 16, 17, 19, 21, 23, 26 and 28 are N_N, N_P, N_P0, N_M,
+                    ' N_M0, N_PM and N_PM0.
                     Select Case iType
-                        Case 16, 17, 19, 21, 23, 25, 26, 28 : iValue = iKeyAscii
+                        Case 16, 17, 19, 21, 23, 26, 28 : iValue = iKeyAscii
                         Case Else : iValue = 0
                     End Select
                     ' A point needs a digit before it and may appear only once. The texts "", "+"
@@ -927,9 +929,7 @@ Public Class ComboBoxEx
                 Case Qualanix_SelectCondition.Right
                     For iValue = 0 To iListCnt
                         sTemp = Me.Items(iValue).ToString
-                        ' This tests that the last occurrence ends the item. For example, "12.
-                        ' Red" with "Red" gives 4 = 7 - 3.
-                        If sTemp.LastIndexOf(sValue) = sTemp.Length - sValue.Length Then
+                        If sTemp.EndsWith(sValue) Then
                             Me.Text = sTemp
                             Return True
                         End If
@@ -1030,7 +1030,7 @@ Public Class ComboBoxEx
             If sValues.IndexOf(sSeparator) >= 0 Then
                 Dim i As Integer
                 Dim iCnt As Integer
-                Dim arr() As String = sValues.Split(sSeparator)
+                Dim arr() As String = sValues.Split(New String() {sSeparator}, StringSplitOptions.None)
 
                 iCnt = arr.Length - 1
                 For i = 0 To iCnt

@@ -90,6 +90,8 @@ Public Class ControlsTests
             Assert.Equal("12", Typed(box, "1a2-"))
             box.Qualanix_DataType = TextBoxEx.Qualanix_TextType.O_PostalCode
             Assert.Equal("518", Typed(box, "5x18"))
+            box.Qualanix_DataType = TextBoxEx.Qualanix_TextType.N_MI
+            Assert.Equal("-1", Typed(box, "-1"))
         End Using
     End Sub
 
@@ -125,6 +127,8 @@ Public Class ControlsTests
     <Fact>
     Public Sub ComboBoxFiltersValidatesSelectsAndSplits()
         Using box As New TypedComboBox
+            box.Qualanix_DataType = ComboBoxEx.Qualanix_TextType.N_MI0
+            Assert.Equal("-"c, box.Type("-"c))
             box.Qualanix_DataType = ComboBoxEx.Qualanix_TextType.O_Telephone
             Assert.Equal("本项目只能输入电话号码格式的内容", box.Check("12-34"))
             Assert.Equal("", box.Check("13812345678"))
@@ -147,9 +151,12 @@ Public Class ControlsTests
             f.Show()
             box.Qualanix_LotAddItems("a;;b;", ";", True)
             Assert.Equal("a;b", box.Qualanix_ItemValues())
+            ' the menu, switched off and on again, can be used
+            box.Qualanix_EnableMenu = False
             box.Qualanix_EnableMenu = True
             box.Qualanix_ItemType = ListBoxEx.ItemType.DateTime
             box.RightClick()
+            Assert.True(box.cmsMenu.Enabled)
             Assert.True(box.M_Add_DateTime.Available)
             Assert.False(box.M_Add_File.Available)
             box.cmsMenu.Close()
@@ -167,6 +174,8 @@ Public Class ControlsTests
             box.SelectedIndex = 0
             box.M_Del_Selected.PerformClick()
             Assert.Equal("b;2026-12-31 23:59:58", box.Qualanix_ItemValues())
+            box.Qualanix_LotAddItems("New York, Paris", ", ", True)
+            Assert.Equal("New York;Paris", box.Qualanix_ItemValues())
         End Using
     End Sub
 
