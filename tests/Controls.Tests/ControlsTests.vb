@@ -202,18 +202,25 @@ Public Class ControlsTests
         Dim sDir As String = Path.Combine(Path.GetTempPath(), "log_" & Guid.NewGuid.ToString("N")) & "/"
         Dim h As New Handling("Test")
         GetType(Handling).GetField("psAppPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(h, sDir)
+        Dim oError As Exception = Nothing
         Try
             Try
                 Throw New IOException("disk full")
             Catch ex As IOException
-                h.Show(ex, "Backup", "备份时出错", "memo", False, True)
+                oError = ex
             End Try
+            h.Show(oError, "Backup", "备份时出错", "memo", False, True)
             h.SaveEvent("任务开始", "T01")
             Dim sDay As String = Today.ToString("yyyyMMdd")
             Dim sLog As String = File.ReadAllText(sDir & "Log/Qualanix_Test_" & sDay & ".Log")
             Assert.Contains("错误提示: 备份时出错", sLog)
             Assert.Contains("错误详情: disk full", sLog)
             Assert.Contains("事件内容: 任务开始", File.ReadAllText(sDir & "Log/QualanixEvent_Test_" & sDay & ".Log"))
+            ' when the Log folder can't be made, the record goes into the program folder
+            Directory.Delete(sDir & "Log", True)
+            File.WriteAllText(sDir & "Log", "")
+            h.Show(oError, "Backup", "备份时出错", "memo", False, True)
+            Assert.Contains("错误详情: disk full", File.ReadAllText(sDir & "Qualanix_Test_" & sDay & ".Log"))
         Finally
             Directory.Delete(sDir, True)
         End Try

@@ -186,16 +186,4 @@ Public Class TasksFunTests
         Assert.True(poTasks.SaveTask_RunMode(Qualanix_E_RunMode.RunAsForm))
         Assert.Equal(Qualanix_E_RunMode.RunAsForm, poTasks.GetTask_RunMode())
     End Sub
-
-    ''' <summary>An error is still logged, in the program folder, when the Log folder can't be made.</summary>
-    <Fact>
-    Public Sub ErrorLogWithoutALogFolder()
-        File.WriteAllText(psDir & "Log", "")
-        Try
-            Throw New IOException("disk full")
-        Catch ex As Exception
-            Mod_Tasks.poEx.Show(ex, "f", "e", "", False)
-        End Try
-        Assert.Contains("错误详情: disk full", File.ReadAllText(Directory.GetFiles(psDir, "Qualanix_*.Log").Single))
-    End Sub
 End Class
