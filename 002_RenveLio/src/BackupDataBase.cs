@@ -17,6 +17,7 @@ namespace RenveLio
         private MilaRa.Handling poEx = new MilaRa.Handling("Tasks");
         private TasksFun poTaskFun;
         private int piSelectedTaskIndex = -1;
+        private DateTime pdLastCheck = DateTime.Now; // 上次检测任务的时间
 
         public BackupDataBase()
         {
@@ -44,6 +45,7 @@ namespace RenveLio
                     if (Information.IsArray(poTaskFun.aTasks))
                     {
                         TimerTasks.Interval = 1000;
+                        pdLastCheck = DateTime.Now;
                         TimerTasks.Enabled = true;
                     }
                 }
@@ -89,9 +91,9 @@ namespace RenveLio
                 {
                     if (Information.IsDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime))
                     {
-                        // Starts a task only in the exact second of its next run time; a time
-                        // already passed never matches again.
-                        if (DateAndTime.DateDiff(DateInterval.Second, Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime), ldNow, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) == 0)
+                        // Starts a task whose next run time fell in the seconds since the last
+                        // check, so a second the timer skipped is not lost.
+                        if (Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime) > pdLastCheck && Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime) <= ldNow)
                         {
                             piSelectedTaskIndex = i;
 
@@ -102,6 +104,7 @@ namespace RenveLio
                         }
                     }
                 }
+                pdLastCheck = ldNow;
             }
             catch (Exception ex)
             {

@@ -4,6 +4,7 @@ Public Class Frm_Tasks
 
   Public IsLogin As Boolean = False '是否已登陆
   Private piSelectedTaskIndex As Integer = -1
+  Private pdLastCheck As Date = Now '上次检测任务的时间
 
   Private Sub Frm_Tasks_FormClosing(ByVal sender As Object, _
                                    ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -178,12 +179,13 @@ Public Class Frm_Tasks
   Private Sub btnExecute_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExecute.Click
     Try
       If Me.lvTask.SelectedIndices.Count > 0 Then
-        Me.piSelectedTaskIndex = Me.lvTask.SelectedIndices(0)
+        ' The row's code finds the task, since a sorted list no longer follows the task order.
+        Me.piSelectedTaskIndex = Array.FindIndex(poTaskFun.aTasks, Function(t) t.sCode = Me.lvTask.SelectedItems(0).Text)
         ' The current time is shown as the last run time at once, before the task runs on its own
         ' thread.
-        Me.lvTask.Items(Me.piSelectedTaskIndex).SubItems(1).Text = poEx.FmtDateTime(Now, True, "YYYY-MM-DD HH:NN:SS", False)
+        Me.lvTask.SelectedItems(0).SubItems(1).Text = poEx.FmtDateTime(Now, True, "YYYY-MM-DD HH:NN:SS", False)
         Dim oThread As New Threading.Thread(AddressOf ExecuteTask)
-        oThread.Start()
+        oThread.Start(Me.piSelectedTaskIndex)
       Else
         MessageBox.Show("请先选择一个任务", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
       End If
@@ -231,6 +233,7 @@ Public Class Frm_Tasks
       ' without checking.
       If IsArray(poTaskFun.aTasks) Then
         Me.TimerTasks.Interval = 1000
+        pdLastCheck = Now
         Me.TimerTasks.Enabled = True
       End If
     Else
@@ -349,9 +352,10 @@ Public Class Frm_Tasks
 
         sStatus = ""
         For iLoop = 0 To iUBound
-          Me.lvTask.Items.Add(poTaskFun.aTasks(iLoop).sCode)
-          Me.lvTask.Items(iLoop).SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sLastExecuteTime)
-          Me.lvTask.Items(iLoop).SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime)
+          ' Each row is keyed by its task code: a sorted list inserts rows in its own order.
+          Me.lvTask.Items.Add(poTaskFun.aTasks(iLoop).sCode, poTaskFun.aTasks(iLoop).sCode, -1)
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sLastExecuteTime)
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime)
 
           sStatus = ""
           Select Case poTaskFun.aTasks(iLoop).iStatus
@@ -375,8 +379,8 @@ Public Class Frm_Tasks
 
           End Select
 
-          Me.lvTask.Items(iLoop).SubItems.Add(sStatus)
-          Me.lvTask.Items(iLoop).SubItems.Add(poTaskFun.aTasks(iLoop).sDesc)
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(sStatus)
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(poTaskFun.aTasks(iLoop).sDesc)
         Next
       End If
 
@@ -395,8 +399,8 @@ Public Class Frm_Tasks
       Dim tmExec As Date
 
       sStatus = ""
-      ' Converting Now through its string form drops the milliseconds, so the second-level
-      ' DateDiff compares whole seconds.
+      ' Converting Now through its string form drops the milliseconds, so the comparisons below
+      ' work in whole seconds.
       tmExec = CType(Now.ToString, Date)
 
       For iLoop = 0 To iUBound
@@ -404,14 +408,13 @@ Public Class Frm_Tasks
           Continue For
         End If
 
-        ' A task fires only when its next run time equals the current second, so the one-second
-        ' timer must keep ticking in Form mode; a tick that skips that second does not start the
-        ' task.
-        If DateDiff(DateInterval.Second, CType(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime, Date), tmExec) = 0 Then
-          Me.lvTask.Items(iLoop).SubItems(1).Text = poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime
+        ' A task fires when its next run time fell in the seconds since the last check, so a tick
+        ' that skips a second still starts the task.
+        If CType(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime, Date) > pdLastCheck And CType(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime, Date) <= tmExec Then
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems(1).Text = poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime
           ' The due time becomes the shown last run time, and the next time is recomputed from
           ' ExecuteTime.
-          Me.lvTask.Items(iLoop).SubItems(2).Text = poTaskFun.GetNextExecuteTime(poTaskFun.aTasks(iLoop).ExecuteTime)
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems(2).Text = poTaskFun.GetNextExecuteTime(poTaskFun.aTasks(iLoop).ExecuteTime)
 
 
           ' This uses the same status text as LoadTaskList. Keep both lists in step.
@@ -435,24 +438,24 @@ Public Class Frm_Tasks
               sStatus = "未知"
 
           End Select
-          Me.lvTask.Items(iLoop).SubItems(3).Text = sStatus
+          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems(3).Text = sStatus
 
-          ' ExecuteTask reads piSelectedTaskIndex when its thread runs, so the field is set just
-          ' before each thread is started.
+          ' Each thread is handed its own task index, since the field changes with each later match.
           Me.piSelectedTaskIndex = iLoop
           Dim oThread As New Threading.Thread(AddressOf ExecuteTask)
-          oThread.Start()
+          oThread.Start(iLoop)
 
         End If
       Next
+      pdLastCheck = tmExec
 
     Catch ex As Exception
       poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "检测任务是否已到运行时间时出错", "", True, True)
     End Try
   End Sub
 
-  Private Sub ExecuteTask()
-    poTaskFun.ExecuteTask(Me.piSelectedTaskIndex)
+  Private Sub ExecuteTask(ByVal oTaskIndex As Object)
+    poTaskFun.ExecuteTask(CInt(oTaskIndex))
   End Sub
 
   Private Sub ReadLogFile(ByVal sFile As String)
@@ -616,6 +619,7 @@ Public Class Frm_Tasks
 
       oProcess = Process.Start(oProcessInfo)
       oProcess.WaitForExit(30000)
+      oProcess.Close()
 
       oProcessInfo.Arguments = "start """ & sServiceName.Replace("""", "") & """"
       oProcess = Process.Start(oProcessInfo)

@@ -83,22 +83,27 @@ Public Class TaskFormsTests
         File.WriteAllText(psDir & "src/a.txt", "aaa")
         AddTask("T01", "图片")
         AddTask("T02", "文档")
+        AddTask("T03", "音乐")
         Using f As New Frm_Tasks
             f.Show()
-            f.lvTask.Items(0).Selected = True
+            ' sorted down, as clicks on a column header leave the list: a row's place is no longer its task's
+            f.lvTask.Sorting = SortOrder.Descending
+            f.lvTask.Items(1).Selected = True
             Dim sAsked As String = ""
             AnswerMessageBox(Sub(s) sAsked = s)
             f.btnDelete.PerformClick()
-            Assert.Equal("确定要删除选择的任务[ T01 ]吗？", sAsked)
-            Assert.Equal({"T02"}, Column(f, 0))
+            Assert.Equal("确定要删除选择的任务[ T02 ]吗？", sAsked)
+            Assert.Equal({"T03", "T01"}, Column(f, 0))
+            Assert.Equal({"音乐", "图片"}, Column(f, 4))
             f.lvTask.Items(0).Selected = True
             f.btnExecute.PerformClick()
             Assert.StartsWith(Today.ToString("yyyy-MM-dd"), f.lvTask.Items(0).SubItems(1).Text)
             For i As Integer = 1 To 100
-                If File.Exists(psDir & "dst_T02/a.txt") Then Exit For
+                If File.Exists(psDir & "dst_T03/a.txt") Then Exit For
                 Threading.Thread.Sleep(100)
             Next
-            Assert.Equal("aaa", File.ReadAllText(psDir & "dst_T02/a.txt"))
+            Assert.Equal("aaa", File.ReadAllText(psDir & "dst_T03/a.txt"))
+            Assert.False(Directory.Exists(psDir & "dst_T01"))
         End Using
     End Sub
 
@@ -124,16 +129,21 @@ Public Class TaskFormsTests
     Public Sub TheWindowTimerStartsADueTask()
         File.WriteAllText(psDir & "src/a.txt", "aaa")
         AddTask("T01", "图片")
+        AddTask("T02", "文档")
+        ' both are due in the same second, which a tick every three seconds skips
         poTaskFun.aTasks(0).ExecuteTime.sNextExecuteTime = Now.AddSeconds(2).ToString("yyyy-MM-dd HH:mm:ss")
+        poTaskFun.aTasks(1).ExecuteTime.sNextExecuteTime = poTaskFun.aTasks(0).ExecuteTime.sNextExecuteTime
         Using f As New Frm_Tasks
             f.Show()
+            f.TimerTasks.Interval = 3000
             f.TimerTasks.Enabled = True
-            For i As Integer = 1 To 60
+            For i As Integer = 1 To 80
                 Application.DoEvents()
-                If File.Exists(psDir & "dst_T01/a.txt") Then Exit For
+                If File.Exists(psDir & "dst_T01/a.txt") AndAlso File.Exists(psDir & "dst_T02/a.txt") Then Exit For
                 Threading.Thread.Sleep(100)
             Next
             Assert.True(File.Exists(psDir & "dst_T01/a.txt"))
+            Assert.True(File.Exists(psDir & "dst_T02/a.txt"))
         End Using
     End Sub
 

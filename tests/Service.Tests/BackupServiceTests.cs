@@ -93,7 +93,8 @@ namespace Service.Tests
                 Assert.True(tasks.SaveTaskInfo(Task("D1", server.Port, "s3cret", psDir)));
                 Assert.True(tasks.SaveTaskInfo(Task("D2", server.Port, "wrong", psDir)));
                 typeof(BackupDataBase).GetField("poTaskFun", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(svc, tasks);
-                svc.TimerTasks.Interval = 1000;
+                // a tick every four seconds skips the second the tasks are due in
+                svc.TimerTasks.Interval = 4000;
                 svc.TimerTasks.Enabled = true;
                 WaitUntil(() => File.Exists(psDir + "D1.bak") && EventLog().Contains("[D2]任务完成"));
                 svc.TimerTasks.Enabled = false;
