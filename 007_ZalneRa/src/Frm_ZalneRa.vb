@@ -69,6 +69,7 @@ Public Class Frm_ZalneRa
                 Me.bLogin = True
             Else
                 Me.Close()
+                Exit Sub
             End If
 
             Me.Text = Me.oForm.Text

@@ -199,7 +199,7 @@ Friend Class Frm_BackupDatabase
                 txtTaskCode.Focus()
                 Return False
             End If
-            If IsNumeric(txtDB_ServerPort.Text) = False Then
+            If Integer.TryParse(txtDB_ServerPort.Text, 0) = False Then
                 MessageBox.Show("【" & Text & "】数据库连接设置中的[服务器端口]只能为数值，默认可填数字零", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtDB_ServerPort.Focus()
                 Return False
@@ -222,7 +222,7 @@ Friend Class Frm_BackupDatabase
                 txtDB_DatabaseName.Focus()
                 Return False
             End If
-            If IsNumeric(txtDB_ConnectionTimeout.Text) = False Then
+            If Integer.TryParse(txtDB_ConnectionTimeout.Text, 0) = False Then
                 MessageBox.Show("【" & Text & "】数据库连接设置中的[连接超时]只能为数值，默认可填数字零", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtDB_ConnectionTimeout.Focus()
                 Return False

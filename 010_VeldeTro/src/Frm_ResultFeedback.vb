@@ -172,10 +172,9 @@ Friend Class Frm_ResultFeedback
             oStructure.bSendEmail = chkMsgToEmail.Checked
             oStructure.bSendMessage = chkMsgToCell.Checked
             oStructure.sSmtpHost = txtSmtpHost.Text
-            ' Integer.Parse throws if the port text is not a whole number. InputCheck tests the
-            ' port only when e-mail is checked. If it throws, the Catch returns the structure
-            ' filled only up to this point.
-            oStructure.iSmtpPort = Integer.Parse(txtSmtpPort.Text)
+            ' InputCheck tests the port only when e-mail is checked; a port that is not a whole
+            ' number is kept as 0, so the fields after it are still gathered.
+            Integer.TryParse(txtSmtpPort.Text, oStructure.iSmtpPort)
             oStructure.sSmtpAccount = txtSmtpAccount.Text
             oStructure.sSmtpPasswrod = txtSmtpPassword.Text
             oStructure.sToAddress = txtToAddress.Text

@@ -210,7 +210,7 @@ Friend Class Frm_TaskEdit
             End If
 
         Catch ex As Exception
-
+            poEx.Show(ex, Reflection.MethodBase.GetCurrentMethod.Name, "保存任务时出错", "", True, True)
         End Try
 
     End Sub

@@ -119,9 +119,7 @@ Public Module Mod_Tasks
                     Exit Function
                 Else
                     Dim oElem As XmlNode = oXml.CreateElement(sElementName)
-                    ' InnerXml parses sValue as markup, so text with a bare < or & throws and the
-                    ' function returns False.
-                    oElem.InnerXml = sValue
+                    oElem.InnerText = sValue
                     oNode.AppendChild(oElem)
                     oXml.Save(sXmlFile)
                     CreateXmlElement = True
@@ -171,7 +169,8 @@ Public Module Mod_Tasks
                 Dim xnode As XmlNode
                 ' Every match is removed unless sPartValue is "first" in any letter case. No
                 ' matches still saves the file and returns True.
-                For Each xnode In nodelist
+                ' The matches are copied first: removing a node invalidates the live list.
+                For Each xnode In nodelist.Cast(Of XmlNode).ToArray
                     xnode.ParentNode.RemoveChild(xnode)
                     If sPartValue.ToLower = "first" Then Exit For
                 Next
@@ -229,6 +228,7 @@ Public Module Mod_Tasks
                 ' With bCreate set, a missing child is created through CreateXmlElement, which
                 ' reloads the file from disk and appends under the first sXPath match.
                 If oNd Is Nothing And bCreate Then Return CreateXmlElement(sXmlFile, sXPath, sElementName, sValue, bShowException)
+                If oNd Is Nothing Then Return False
                 oNd.InnerText = sValue
                 oXml.Save(sXmlFile)
                 Return True

@@ -251,15 +251,15 @@ Public Class TasksFun
             oElement.SetAttribute("Code", oTask.sCode)
 
             oSubElement = oXmlDoc.CreateElement("Code")
-            oSubElement.InnerXml = oTask.sCode
+            oSubElement.InnerText = oTask.sCode
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("Desc")
-            oSubElement.InnerXml = oTask.sDesc
+            oSubElement.InnerText = oTask.sDesc
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("Status")
-            oSubElement.InnerXml = oTask.iStatus
+            oSubElement.InnerText = oTask.iStatus
             oElement.AppendChild(oSubElement)
 
             oNode.AppendChild(oElement)
@@ -529,7 +529,7 @@ Public Class TasksFun
                         iMax = aTasks(iIndex).bfTask.aNotBackupFileNameContainChars.Length - 1
                         For i = 0 To iMax
                             If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.aNotBackupFileNameContainChars(i)) Then
-                                If subfile.Name.IndexOf(aTasks(iIndex).bfTask.aNotBackupFileNameContainChars(i)) >= 0 Then
+                                If subfile.Name.ToLower.IndexOf(aTasks(iIndex).bfTask.aNotBackupFileNameContainChars(i)) >= 0 Then
                                     bContinueCopy = False
                                     Exit For
                                 End If
@@ -587,7 +587,7 @@ Public Class TasksFun
                     iMax = aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars.Length - 1
                     For i = 0 To iMax
                         If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars(i)) Then
-                            If subdir.Name.IndexOf(aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars(i)) >= 0 Then
+                            If subdir.Name.ToLower.IndexOf(aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars(i)) >= 0 Then
                                 bContinueCopy = False
                                 Exit For
                             End If
@@ -649,7 +649,9 @@ Public Class TasksFun
                 If sDstFileDirEx.Length + sDstFileNameEx.Length + 1 > 259 Then
                     iLastCharPosition = 259 - sDstFileDirEx.Length - 1
 
-                    If sDstFileNameEx.LastIndexOf(".") < 8 Then
+                    If sDstFileNameEx.LastIndexOf(".") < 0 Then
+                        sDstFileNameEx = sDstFileNameEx.Substring(0, iLastCharPosition)
+                    ElseIf sDstFileNameEx.LastIndexOf(".") < 8 Then
                         sDstFileNameEx = sDstFileNameEx.Substring(0, sDstFileNameEx.LastIndexOf(".")) _
                             & sDstFileNameEx.Substring(sDstFileNameEx.LastIndexOf("."), iLastCharPosition - sDstFileNameEx.LastIndexOf("."))
                     Else
@@ -768,36 +770,36 @@ Public Class TasksFun
             oElement.SetAttribute("Code", oTask.sCode)
 
             oSubElement = oXmlDoc.CreateElement("Code")
-            oSubElement.InnerXml = oTask.sCode
+            oSubElement.InnerText = oTask.sCode
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Desc")
-            oSubElement.InnerXml = oTask.sDesc
+            oSubElement.InnerText = oTask.sDesc
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("CompleteShutdown")
-            oSubElement.InnerXml = oTask.bCompleteShutdown
+            oSubElement.InnerText = oTask.bCompleteShutdown
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("BackupType")
-            oSubElement.InnerXml = oTask.iBackupType
+            oSubElement.InnerText = oTask.iBackupType
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DataType")
-            oSubElement.InnerXml = oTask.iDataType
+            oSubElement.InnerText = oTask.iDataType
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("SrcMedia")
-            oSubElement.InnerXml = oTask.iSrcMedia
+            oSubElement.InnerText = oTask.iSrcMedia
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SrcPath")
-            oSubElement.InnerXml = oTask.sSrcPath
+            oSubElement.InnerText = oTask.sSrcPath
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SrcMappedDrive")
-            oSubElement.InnerXml = oTask.sSrcMappedDrive
+            oSubElement.InnerText = oTask.sSrcMappedDrive
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SrcMappedPath")
-            oSubElement.InnerXml = oTask.sSrcMappedPath
+            oSubElement.InnerText = oTask.sSrcMappedPath
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SrcUserID")
-            oSubElement.InnerXml = oTask.sSrcUserID
+            oSubElement.InnerText = oTask.sSrcUserID
             oElement.AppendChild(oSubElement)
             If Not String.IsNullOrEmpty(oTask.sSrcUserPwd) Then
                 sThisValue = gen.EnDes(oTask.sSrcUserPwd, psCryptKey, False)
@@ -805,29 +807,29 @@ Public Class TasksFun
                 sThisValue = ""
             End If
             oSubElement = oXmlDoc.CreateElement("SrcUserPwd")
-            oSubElement.InnerXml = sThisValue
+            oSubElement.InnerText = sThisValue
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SrcDisConnAndReConn")
-            oSubElement.InnerXml = oTask.bSrcDisConnAndReConn
+            oSubElement.InnerText = oTask.bSrcDisConnAndReConn
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SrcAutoDisconnect")
-            oSubElement.InnerXml = oTask.bSrcAutoDisconnect
+            oSubElement.InnerText = oTask.bSrcAutoDisconnect
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("DstMedia")
-            oSubElement.InnerXml = oTask.iDstMedia
+            oSubElement.InnerText = oTask.iDstMedia
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DstPath")
-            oSubElement.InnerXml = oTask.sDstPath
+            oSubElement.InnerText = oTask.sDstPath
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DstMappedDrive")
-            oSubElement.InnerXml = oTask.sDstMappedDrive
+            oSubElement.InnerText = oTask.sDstMappedDrive
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DstMappedPath")
-            oSubElement.InnerXml = oTask.sDstMappedPath
+            oSubElement.InnerText = oTask.sDstMappedPath
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DstUserID")
-            oSubElement.InnerXml = oTask.sDstUserID
+            oSubElement.InnerText = oTask.sDstUserID
             oElement.AppendChild(oSubElement)
             If Not String.IsNullOrEmpty(oTask.sDstUserPwd) Then
                 sThisValue = gen.EnDes(oTask.sDstUserPwd, psCryptKey, False)
@@ -835,45 +837,45 @@ Public Class TasksFun
                 sThisValue = ""
             End If
             oSubElement = oXmlDoc.CreateElement("DstUserPwd")
-            oSubElement.InnerXml = sThisValue
+            oSubElement.InnerText = sThisValue
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DstDisConnAndReConn")
-            oSubElement.InnerXml = oTask.bDstDisConnAndReConn
+            oSubElement.InnerText = oTask.bDstDisConnAndReConn
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DstAutoDisconnect")
-            oSubElement.InnerXml = oTask.bDstAutoDisconnect
+            oSubElement.InnerText = oTask.bDstAutoDisconnect
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("NotBackupFolderNameContainChars")
-            oSubElement.InnerXml = oTask.sNotBackupFolderNameContainChars.ToLower
+            oSubElement.InnerText = oTask.sNotBackupFolderNameContainChars.ToLower
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("NotBackupFileNameContainChars")
-            oSubElement.InnerXml = oTask.sNotBackupFileNameContainChars.ToLower
+            oSubElement.InnerText = oTask.sNotBackupFileNameContainChars.ToLower
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("NotBackupExt")
-            oSubElement.InnerXml = oTask.sNotBackupExt.ToLower
+            oSubElement.InnerText = oTask.sNotBackupExt.ToLower
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("OnlyBackupExt")
-            oSubElement.InnerXml = oTask.sOnlyBackupExt.ToLower
+            oSubElement.InnerText = oTask.sOnlyBackupExt.ToLower
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SizeLT")
-            oSubElement.InnerXml = oTask.sSizeLT
+            oSubElement.InnerText = oTask.sSizeLT
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SizeGT")
-            oSubElement.InnerXml = oTask.sSizeGT
+            oSubElement.InnerText = oTask.sSizeGT
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("LMTimeLT")
-            oSubElement.InnerXml = oTask.sLMTimeLT
+            oSubElement.InnerText = oTask.sLMTimeLT
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("LMTimeGT")
-            oSubElement.InnerXml = oTask.sLMTimeGT
+            oSubElement.InnerText = oTask.sLMTimeGT
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("OnlyBackupDoc")
-            oSubElement.InnerXml = oTask.sOnlyBackupDoc.ToLower
+            oSubElement.InnerText = oTask.sOnlyBackupDoc.ToLower
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("NotBackupDoc")
-            oSubElement.InnerXml = oTask.sNotBackupDoc.ToLower
+            oSubElement.InnerText = oTask.sNotBackupDoc.ToLower
             oElement.AppendChild(oSubElement)
 
             oNode.AppendChild(oElement)
@@ -1072,29 +1074,29 @@ Public Class TasksFun
             oElement.SetAttribute("Code", oTask.sCode)
 
             oSubElement = oXmlDoc.CreateElement("Code")
-            oSubElement.InnerXml = oTask.sCode
+            oSubElement.InnerText = oTask.sCode
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Desc")
-            oSubElement.InnerXml = oTask.sDesc
+            oSubElement.InnerText = oTask.sDesc
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("CompleteShutdown")
-            oSubElement.InnerXml = oTask.bCompleteShutdown
+            oSubElement.InnerText = oTask.bCompleteShutdown
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("DB_Driver")
-            oSubElement.InnerXml = oTask.sDB_Driver
+            oSubElement.InnerText = oTask.sDB_Driver
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DB_NTAuthentication")
-            oSubElement.InnerXml = oTask.sDB_NTAuthentication
+            oSubElement.InnerText = oTask.sDB_NTAuthentication
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DB_ServerName")
-            oSubElement.InnerXml = oTask.sDB_ServerName
+            oSubElement.InnerText = oTask.sDB_ServerName
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DB_ServerPort")
-            oSubElement.InnerXml = oTask.iDB_ServerPort
+            oSubElement.InnerText = oTask.iDB_ServerPort
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DB_UID")
-            oSubElement.InnerXml = oTask.sDB_UID
+            oSubElement.InnerText = oTask.sDB_UID
             oElement.AppendChild(oSubElement)
             If Not oTask.sDB_PWD = "" Then
                 sThisValue = gen.EnDes(oTask.sDB_PWD, psCryptKey, False)
@@ -1102,29 +1104,29 @@ Public Class TasksFun
                 sThisValue = ""
             End If
             oSubElement = oXmlDoc.CreateElement("DB_PWD")
-            oSubElement.InnerXml = sThisValue
+            oSubElement.InnerText = sThisValue
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DB_DatabaseName")
-            oSubElement.InnerXml = oTask.sDB_DatabaseName
+            oSubElement.InnerText = oTask.sDB_DatabaseName
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("DB_ConnectionTimeout")
-            oSubElement.InnerXml = oTask.iDB_ConnectionTimeout
+            oSubElement.InnerText = oTask.iDB_ConnectionTimeout
             oElement.AppendChild(oSubElement)
 
             oSubElement = oXmlDoc.CreateElement("Bak_BackupPath")
-            oSubElement.InnerXml = oTask.sBak_BackupPath
+            oSubElement.InnerText = oTask.sBak_BackupPath
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_BackupName")
-            oSubElement.InnerXml = oTask.sBak_BackupName
+            oSubElement.InnerText = oTask.sBak_BackupName
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_MappedDrive")
-            oSubElement.InnerXml = oTask.sBak_MappedDrive
+            oSubElement.InnerText = oTask.sBak_MappedDrive
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_MappedPath")
-            oSubElement.InnerXml = oTask.sBak_MappedPath
+            oSubElement.InnerText = oTask.sBak_MappedPath
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_ShareUserID")
-            oSubElement.InnerXml = oTask.sBak_ShareUserID
+            oSubElement.InnerText = oTask.sBak_ShareUserID
             oElement.AppendChild(oSubElement)
             If Not oTask.sBak_ShareUserPwd = "" Then
                 sThisValue = gen.EnDes(oTask.sBak_ShareUserPwd, psCryptKey, False)
@@ -1132,19 +1134,19 @@ Public Class TasksFun
                 sThisValue = ""
             End If
             oSubElement = oXmlDoc.CreateElement("Bak_ShareUserPwd")
-            oSubElement.InnerXml = sThisValue
+            oSubElement.InnerText = sThisValue
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_Differential")
-            oSubElement.InnerXml = oTask.bBak_Differential
+            oSubElement.InnerText = oTask.bBak_Differential
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_Compression")
-            oSubElement.InnerXml = oTask.bBak_Compression
+            oSubElement.InnerText = oTask.bBak_Compression
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_CheckSum")
-            oSubElement.InnerXml = oTask.bBak_CheckSum
+            oSubElement.InnerText = oTask.bBak_CheckSum
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Bak_OverWrite")
-            oSubElement.InnerXml = oTask.bBak_OverWrite
+            oSubElement.InnerText = oTask.bBak_OverWrite
             oElement.AppendChild(oSubElement)
 
             oNode.AppendChild(oElement)
@@ -1700,37 +1702,37 @@ Public Class TasksFun
             oElement.SetAttribute("Code", oTask.sCode)
 
             oSubElement = oXmlDoc.CreateElement("Cycle")
-            oSubElement.InnerXml = oTask.sCycle
+            oSubElement.InnerText = oTask.sCycle
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Years")
-            oSubElement.InnerXml = oTask.sYears
+            oSubElement.InnerText = oTask.sYears
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Months")
-            oSubElement.InnerXml = oTask.sMonths
+            oSubElement.InnerText = oTask.sMonths
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Days")
-            oSubElement.InnerXml = oTask.sDays
+            oSubElement.InnerText = oTask.sDays
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Weeks")
-            oSubElement.InnerXml = oTask.sWeeks
+            oSubElement.InnerText = oTask.sWeeks
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Hours")
-            oSubElement.InnerXml = oTask.sHours
+            oSubElement.InnerText = oTask.sHours
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Minutes")
-            oSubElement.InnerXml = oTask.sMinutes
+            oSubElement.InnerText = oTask.sMinutes
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("Seconds")
-            oSubElement.InnerXml = oTask.sSeconds
+            oSubElement.InnerText = oTask.sSeconds
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("OtherTimes")
-            oSubElement.InnerXml = oTask.sOtherTimes
+            oSubElement.InnerText = oTask.sOtherTimes
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("LastExecuteTime")
-            oSubElement.InnerXml = oTask.sLastExecuteTime
+            oSubElement.InnerText = oTask.sLastExecuteTime
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("NextExecuteTime")
-            oSubElement.InnerXml = oTask.sNextExecuteTime
+            oSubElement.InnerText = oTask.sNextExecuteTime
             oElement.AppendChild(oSubElement)
 
             oNode.AppendChild(oElement)
@@ -1823,49 +1825,49 @@ Public Class TasksFun
             oElement.SetAttribute("Code", oTask.sCode)
 
             oSubElement = oXmlDoc.CreateElement("Condition")
-            oSubElement.InnerXml = oTask.iCondition
+            oSubElement.InnerText = oTask.iCondition
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SendEmail")
-            oSubElement.InnerXml = oTask.bSendEmail.ToString
+            oSubElement.InnerText = oTask.bSendEmail.ToString
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SendMessage")
-            oSubElement.InnerXml = oTask.bSendMessage.ToString
+            oSubElement.InnerText = oTask.bSendMessage.ToString
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SmtpHost")
-            oSubElement.InnerXml = oTask.sSmtpHost
+            oSubElement.InnerText = oTask.sSmtpHost
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SmtpPort")
-            oSubElement.InnerXml = oTask.iSmtpPort
+            oSubElement.InnerText = oTask.iSmtpPort
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SmtpAccount")
-            oSubElement.InnerXml = oTask.sSmtpAccount
+            oSubElement.InnerText = oTask.sSmtpAccount
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("SmtpPasswrod")
-            oSubElement.InnerXml = gen.EnDes(oTask.sSmtpPasswrod, psCryptKey, False)
+            oSubElement.InnerText = gen.EnDes(oTask.sSmtpPasswrod, psCryptKey, False)
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("ToAddress")
-            oSubElement.InnerXml = oTask.sToAddress
+            oSubElement.InnerText = oTask.sToAddress
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("EnableSSL")
-            oSubElement.InnerXml = oTask.sEnableSSL
+            oSubElement.InnerText = oTask.sEnableSSL
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("MsgSvrUrl")
-            oSubElement.InnerXml = oTask.sMsgSvrUrl
+            oSubElement.InnerText = oTask.sMsgSvrUrl
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("MsgMethod")
-            oSubElement.InnerXml = oTask.sMsgMethod
+            oSubElement.InnerText = oTask.sMsgMethod
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("MsgSvrUID")
-            oSubElement.InnerXml = oTask.sMsgSvrUID
+            oSubElement.InnerText = oTask.sMsgSvrUID
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("MsgSvrPWD")
-            oSubElement.InnerXml = gen.EnDes(oTask.sMsgSvrPWD, psCryptKey, False)
+            oSubElement.InnerText = gen.EnDes(oTask.sMsgSvrPWD, psCryptKey, False)
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("MsgRecCell")
-            oSubElement.InnerXml = oTask.sMsgRecCell
+            oSubElement.InnerText = oTask.sMsgRecCell
             oElement.AppendChild(oSubElement)
             oSubElement = oXmlDoc.CreateElement("MsgOtherPara")
-            oSubElement.InnerXml = gen.EnDes(oTask.sMsgOtherPara, psCryptKey, False)
+            oSubElement.InnerText = gen.EnDes(oTask.sMsgOtherPara, psCryptKey, False)
             oElement.AppendChild(oSubElement)
 
             oNode.AppendChild(oElement)

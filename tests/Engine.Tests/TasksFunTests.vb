@@ -55,10 +55,14 @@ Public Class TasksFunTests
 
     <Fact>
     Public Sub TasksAreSavedReadBackAndDeleted()
-        Assert.True(poTasks.SaveTaskInfo(FilesTask("T01", Qualanix_E_BackupFilesType.Full)))
-        Dim t As Qualanix_S_TaskInformation = poTasks.GetTaskInfo("T01")
-        Assert.Equal("文档备份", t.sDesc)
-        Assert.Equal(psDir & "src", t.bfTask.sSrcPath)
+        ' text is saved as it is, markup characters included
+        Dim t As Qualanix_S_TaskInformation = FilesTask("T01", Qualanix_E_BackupFilesType.Full)
+        t.sDesc = "文档 & 图片 <备份>"
+        t.bfTask.sSrcPath = psDir & "R&D"
+        Assert.True(poTasks.SaveTaskInfo(t))
+        t = poTasks.GetTaskInfo("T01")
+        Assert.Equal("文档 & 图片 <备份>", t.sDesc)
+        Assert.Equal(psDir & "R&D", t.bfTask.sSrcPath)
         Assert.Equal("src-secret", t.bfTask.sSrcUserPwd)
         Assert.DoesNotContain("src-secret", File.ReadAllText(poTasks.psConfigFile))
         Assert.Equal((Today.Year + 1) & "-01-01 02:30:00", t.ExecuteTime.sNextExecuteTime)
@@ -123,16 +127,16 @@ Public Class TasksFunTests
         File.WriteAllText(psDir & "src/old.txt", "o")
         File.SetLastWriteTime(psDir & "src/old.txt", New Date(2000, 1, 1))
         File.WriteAllText(psDir & "src/sub/b.doc", "bb")
-        Directory.CreateDirectory(psDir & "src/cache")
-        File.WriteAllText(psDir & "src/cache/c.txt", "c")
+        Directory.CreateDirectory(psDir & "src/Cache")
+        File.WriteAllText(psDir & "src/Cache/c.txt", "c")
         Dim t As Qualanix_S_TaskInformation = FilesTask("G", Qualanix_E_BackupFilesType.Full)
         t.bfTask.sNotBackupExt = "|.tmp|"
-        t.bfTask.sNotBackupFolderNameContainChars = "cache"
+        t.bfTask.sNotBackupFolderNameContainChars = "Cache"
         t.bfTask.sLMTimeLT = "2001-01-01"
         Run(t)
         Assert.Equal({"a.txt"}, Directory.GetFiles(psDir & "dst").Select(Function(f) Path.GetFileName(f)).ToArray)
         Assert.True(File.Exists(psDir & "dst/sub/b.doc"))
-        Assert.False(Directory.Exists(psDir & "dst/cache"))
+        Assert.False(Directory.Exists(psDir & "dst/Cache"))
 
         Directory.Delete(psDir & "dst", True)
         t = FilesTask("G", Qualanix_E_BackupFilesType.Full)
@@ -140,7 +144,9 @@ Public Class TasksFunTests
         t.bfTask.sNotBackupFileNameContainChars = "zzz"
         t.bfTask.sSizeGT = "0.000001" ' at most about one byte
         File.WriteAllText(psDir & "src/sub/one.doc", "1")
+        File.WriteAllText(psDir & "src/sub/ZZZ.doc", "1")
         Run(t)
+        Assert.False(File.Exists(psDir & "dst/sub/ZZZ.doc"))
         Assert.True(File.Exists(psDir & "dst/sub/one.doc"))
         Assert.False(File.Exists(psDir & "dst/sub/b.doc"))
         Assert.False(File.Exists(psDir & "dst/a.txt"))

@@ -159,6 +159,7 @@ Public Class TaskFormsTests
             AnswerDialog(Of Frm_TaskEdit)(Sub(oEdit)
                                       Dim bf As Frm_BackupFiles = SubForm(Of Frm_BackupFiles)(oEdit, "oFrm_BackupFiles")
                                       Dim et As Frm_ExecuteTime = SubForm(Of Frm_ExecuteTime)(oEdit, "oFrm_ExecuteTime")
+                                      Dim rf As Frm_ResultFeedback = SubForm(Of Frm_ResultFeedback)(oEdit, "oFrm_ResultFeedback")
                                       AnswerMessageBox(Sub(sText)
                                                            asMessages.Add(sText)
                                                            bf.txtTaskCode.Text = "T09"
@@ -170,6 +171,12 @@ Public Class TaskFormsTests
                                                            et.chklistHours.Qualanix_LotCheckedItems("2")
                                                            et.chklistMinutes.Qualanix_LotCheckedItems("30")
                                                            et.chklistSeconds.Qualanix_LotCheckedItems("0")
+                                                           ' text messages only: the SMTP port may stay empty
+                                                           rf.chkFailed.Checked = True
+                                                           rf.chkMsgToCell.Checked = True
+                                                           rf.txtSmtpPort.Text = ""
+                                                           rf.txtMsgSvrUrl.Text = "http://127.0.0.1/sms"
+                                                           rf.txtMsgRecCell.Text = "13812345678"
                                                            AnswerMessageBox(Sub(sSaved)
                                                                                 asMessages.Add(sSaved)
                                                                                 oEdit.Close()
@@ -185,6 +192,7 @@ Public Class TaskFormsTests
             Assert.Equal((Today.Year + 1) & "-01-01 02:30:00", f.lvTask.Items(0).SubItems(2).Text)
         End Using
         Assert.Equal(psDir & "dst", poTaskFun.GetTaskInfo("T09").bfTask.sDstPath)
+        Assert.Equal("13812345678", poTaskFun.GetTaskInfo("T09").Feedback.sMsgRecCell)
     End Sub
 
     <Fact>
