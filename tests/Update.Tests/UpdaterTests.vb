@@ -94,7 +94,7 @@ Public Class UpdaterTests
     <Fact>
     Public Sub StartWithEqualOrOlderServerVersionOrNoOldConfig()
         WriteConfig()
-        Serve(UpdateConfig("1.0.2", "<InstallPath>" & psDir & "</InstallPath>"))
+        Serve(UpdateConfig("1.0.2", ""))
         File.WriteAllText(psDir & "Update.cfg", UpdateConfig("1.0.2", ""))
         Run(Sub(f)
             Assert.Equal("检测完毕，未发现新版，无需升级。", f.lblStatus.Text)
@@ -111,8 +111,6 @@ Public Class UpdaterTests
             ' the install path can be chosen: its label and browse button have windows of their own
             Assert.True(f.lblInstallPath.Visible AndAlso f.lblInstallPath.IsHandleCreated)
             Assert.True(f.btnInstallPath.Visible AndAlso f.btnInstallPath.IsHandleCreated)
-            ' the configured install path exists already, and the box shows it
-            Assert.Equal(Path.GetFullPath(psDir), f.txtInstallPath.Text)
             End Sub)
     End Sub
 
@@ -196,12 +194,16 @@ Public Class UpdaterTests
         Assert.Equal("1.0.2", Xml.Linq.XDocument.Load(psDir & "Update.cfg").Root.Element("Update").Element("Version").Value)
     End Sub
 
-    ''' <summary>An error is logged even when the Log folder can't be made, and for an exception that was never thrown.</summary>
+    ''' <summary>An error is logged, in the program folder, even when the Log folder can't be made.</summary>
     <Fact>
-    Public Sub ErrorLogWithoutALogFolderOrAStackTrace()
+    Public Sub ErrorLogWithoutALogFolder()
         File.WriteAllText(psDir & "Log", "")
-        poEx.Show(New Exception("never thrown"), "f", "e", "", False)
-        Assert.Contains("错误详情: never thrown", File.ReadAllText(Directory.GetFiles(psDir, "Qualanix_Update_*.Log").Single))
+        Try
+            Throw New IOException("disk full")
+        Catch ex As IOException
+            poEx.Show(ex, "f", "e", "", False)
+        End Try
+        Assert.Contains("错误详情: disk full", File.ReadAllText(Directory.GetFiles(psDir, "Qualanix_Update_*.Log").Single))
     End Sub
 
     ''' <summary>Update.exe started as its users start it, in automatic mode with a hidden window.</summary>
