@@ -93,7 +93,8 @@ namespace RenveLio
                     {
                         // Starts a task whose next run time fell in the seconds since the last
                         // check, so a second the timer skipped is not lost.
-                        if (Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime) > pdLastCheck && Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime) <= ldNow)
+                        DateTime ldNext = Conversions.ToDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime);
+                        if (ldNext > pdLastCheck && ldNext <= ldNow)
                         {
                             piSelectedTaskIndex = i;
 

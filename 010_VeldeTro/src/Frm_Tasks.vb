@@ -353,9 +353,9 @@ Public Class Frm_Tasks
         sStatus = ""
         For iLoop = 0 To iUBound
           ' Each row is keyed by its task code: a sorted list inserts rows in its own order.
-          Me.lvTask.Items.Add(poTaskFun.aTasks(iLoop).sCode, poTaskFun.aTasks(iLoop).sCode, -1)
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sLastExecuteTime)
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime)
+          Dim oItem As ListViewItem = Me.lvTask.Items.Add(poTaskFun.aTasks(iLoop).sCode, poTaskFun.aTasks(iLoop).sCode, -1)
+          oItem.SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sLastExecuteTime)
+          oItem.SubItems.Add(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime)
 
           sStatus = ""
           Select Case poTaskFun.aTasks(iLoop).iStatus
@@ -379,8 +379,8 @@ Public Class Frm_Tasks
 
           End Select
 
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(sStatus)
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems.Add(poTaskFun.aTasks(iLoop).sDesc)
+          oItem.SubItems.Add(sStatus)
+          oItem.SubItems.Add(poTaskFun.aTasks(iLoop).sDesc)
         Next
       End If
 
@@ -410,11 +410,13 @@ Public Class Frm_Tasks
 
         ' A task fires when its next run time fell in the seconds since the last check, so a tick
         ' that skips a second still starts the task.
-        If CType(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime, Date) > pdLastCheck And CType(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime, Date) <= tmExec Then
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems(1).Text = poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime
+        Dim tmNext As Date = CType(poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime, Date)
+        If tmNext > pdLastCheck And tmNext <= tmExec Then
+          Dim oItem As ListViewItem = Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode)
+          oItem.SubItems(1).Text = poTaskFun.aTasks(iLoop).ExecuteTime.sNextExecuteTime
           ' The due time becomes the shown last run time, and the next time is recomputed from
           ' ExecuteTime.
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems(2).Text = poTaskFun.GetNextExecuteTime(poTaskFun.aTasks(iLoop).ExecuteTime)
+          oItem.SubItems(2).Text = poTaskFun.GetNextExecuteTime(poTaskFun.aTasks(iLoop).ExecuteTime)
 
 
           ' This uses the same status text as LoadTaskList. Keep both lists in step.
@@ -438,7 +440,7 @@ Public Class Frm_Tasks
               sStatus = "未知"
 
           End Select
-          Me.lvTask.Items(poTaskFun.aTasks(iLoop).sCode).SubItems(3).Text = sStatus
+          oItem.SubItems(3).Text = sStatus
 
           ' Each thread is handed its own task index, since the field changes with each later match.
           Me.piSelectedTaskIndex = iLoop
