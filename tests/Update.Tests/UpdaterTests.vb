@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -21,7 +21,15 @@ Public Class UpdaterTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         poServer.Dispose()
-        Directory.Delete(psDir, True)
+        ' a program the updater started (main.sh, setup.sh) may still be writing its marker
+        For i As Integer = 1 To 20
+            Try
+                Directory.Delete(psDir, True)
+                Exit For
+            Catch ex As IOException
+                Threading.Thread.Sleep(250)
+            End Try
+        Next
     End Sub
 
     ''' <summary>Config.cfg beside the program, naming the new config on the server and the main program.</summary>
