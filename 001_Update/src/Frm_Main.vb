@@ -34,7 +34,7 @@ Public Class Frm_Main
 
     Private piFilesCount As Integer = 0                       '需要下载的文件总数
     Private pbHasNewVersion As Boolean = False                '是否有新版本
-    Private pbUpdateComleted As Boolean = False               '是否更新完成
+    Private pbUpdateCompleted As Boolean = False              '是否更新完成
 
 #Region " 控件事件处理模块 "
 
@@ -360,13 +360,13 @@ Public Class Frm_Main
             ProgressBar2.Minimum = 0
             ProgressBar2.Maximum = piFilesCount * 2
             ProgressBar2.Value = 0
-            If ExcuteUpdateOrders(1) Then
+            If ExcuteUpdateOrders(UpdateOrders.Download) Then
                 If psInstallAfterDownload = "YES" Then
-                    If ExcuteUpdateOrders(2) Then
+                    If ExcuteUpdateOrders(UpdateOrders.Install) Then
                         UpdateConfigFile()
                         Application.DoEvents()
                         lblStatus.Text = "软件更新成功！"
-                        pbUpdateComleted = True
+                        pbUpdateCompleted = True
                         ExcuteOrdersAfterUpdated(False)
                     Else
                         lblStatus.Text = "软件安装失败！"
@@ -378,7 +378,7 @@ Public Class Frm_Main
                     UpdateConfigFile()
                     Application.DoEvents()
                     lblStatus.Text = "软件更新成功！"
-                    pbUpdateComleted = True
+                    pbUpdateCompleted = True
                     ExcuteOrdersAfterUpdated(False)
                 End If
             Else
@@ -630,7 +630,7 @@ Public Class Frm_Main
             Dim alBytes(iBufferSize) As Byte
             Dim liRead As Integer
             Dim liFileLength As Long
-            Dim liDwonLoad As Long
+            Dim liDownloaded As Long
 
             Dim hwReq As System.Net.HttpWebRequest  '网络请求
             Dim hwRes As System.Net.HttpWebResponse '网络响应
@@ -646,7 +646,7 @@ Public Class Frm_Main
             hsStream = hwRes.GetResponseStream()
             hsLocalStream = New FileStream(sFileName, FileMode.Create)
 
-            '读出数据，分段读取buffer使用字节数为liRead，同时累加至buffer中已读出的字节数liDwonLoad，直到无数据liRead=0。
+            '读出数据，分段读取buffer使用字节数为liRead，同时累加至buffer中已读出的字节数liDownloaded，直到无数据liRead=0。
             liRead = hsStream.Read(alBytes, 0, alBytes.Length)
 
             If Not psUIModel = "DETAILS" Then
@@ -654,19 +654,19 @@ Public Class Frm_Main
                 ProgressBar1.Maximum = CInt(Math.Max(liFileLength, 0))
                 ProgressBar1.Value = 0
             End If
-            liDwonLoad = 0
+            liDownloaded = 0
             Do While liRead > 0
-                liDwonLoad = liRead + liDwonLoad
+                liDownloaded = liRead + liDownloaded
                 '未给出数据长度(-1)时，以已读出的长度为准
-                If liFileLength < liDwonLoad Then liFileLength = liDwonLoad : ProgressBar1.Maximum = CInt(liFileLength)
+                If liFileLength < liDownloaded Then liFileLength = liDownloaded : ProgressBar1.Maximum = CInt(liFileLength)
                 hsLocalStream.Write(alBytes, 0, liRead)
                 '读取剩余数据
                 liRead = hsStream.Read(alBytes, 0, alBytes.Length)
                 If psUIModel = "DETAILS" Then
-                    lvUpdateList.Items(iRow).SubItems(iCol).Text = FormatPercent(liDwonLoad / liFileLength, 0)
+                    lvUpdateList.Items(iRow).SubItems(iCol).Text = FormatPercent(liDownloaded / liFileLength, 0)
                 Else
-                    lblDownLoadStatus.Text = System.IO.Path.GetFileName(sFileName) & " (" & Format((liDwonLoad / 1024), "0.000") & "KB/" & Format((liFileLength / 1024), "0.000") & "KB)"
-                    ProgressBar1.Value = CInt(liDwonLoad)
+                    lblDownLoadStatus.Text = System.IO.Path.GetFileName(sFileName) & " (" & Format((liDownloaded / 1024), "0.000") & "KB/" & Format((liFileLength / 1024), "0.000") & "KB)"
+                    ProgressBar1.Value = CInt(liDownloaded)
                 End If
                 Application.DoEvents()
             Loop
@@ -684,8 +684,7 @@ Public Class Frm_Main
     '更新程序配置文件
     Private Sub UpdateConfigFile()
         Try
-            Dim xwXml As XmlDocument
-            xwXml = New XmlDocument
+            Dim xwXml As New XmlDocument
             xwXml.XmlResolver = Nothing
             xwXml.Load(psNewUpdateConfigFile)
             xwXml.Save(psOldUpdateConfigFile)
@@ -697,7 +696,7 @@ Public Class Frm_Main
     '升级成功，执行后续指令
     Private Sub ExcuteOrdersAfterUpdated(Optional ByVal bClose As Boolean = True)
         Try
-            If pbHasNewVersion And pbUpdateComleted Then
+            If pbHasNewVersion And pbUpdateCompleted Then
                 If pbFirstInstall Then
                     If Not psFirstInstallProgram = "" Then
                         If File.Exists(psFirstInstallProgram) Then

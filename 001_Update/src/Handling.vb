@@ -284,7 +284,6 @@ Friend Class Handling
 
     Public Function FmtDateTime(Optional ByVal sDateTime As String = "", Optional ByVal bAllowNowTime As Boolean = True, Optional ByVal sResultFmt As String = "YYYY-MM-DD HH:NN:SS", Optional ByVal bShowException As Boolean = False) As String
 
-        Dim sTemp As String = sDateTime
         Try
             Dim dtDt As New DateTime
             sDateTime = sDateTime.Replace(".", "-").Trim

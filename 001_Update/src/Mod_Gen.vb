@@ -17,7 +17,6 @@ Module Mod_Gen
     ''' empty old with a non-empty new gives True.
     ''' </summary>
     Public Function CompVersion(ByVal sOldVersion As String, ByVal sNewVersion As String) As Boolean
-        Dim bResult As Boolean = False
         Try
             If sOldVersion = sNewVersion Then
                 Return False
@@ -35,12 +34,12 @@ Module Mod_Gen
                 Dim iNewUBound As Integer = sNewVerArr.GetUpperBound(0)
 
                 Dim i As Integer = 0
-                Dim iMaxUBound As Integer = 0
+                Dim iMinUBound As Integer = 0
 
                 If iOldUBound < iNewUBound Then
-                    iMaxUBound = iOldUBound
+                    iMinUBound = iOldUBound
                 Else
-                    iMaxUBound = iNewUBound
+                    iMinUBound = iNewUBound
                 End If
 
                 Dim iOldVer As Integer = 0
@@ -48,7 +47,7 @@ Module Mod_Gen
 
                 ' Only the part counts both versions share are compared, so "1.2" against "1.2.1"
                 ' returns False. Parts compare as numbers, so "1.9" against "1.10" returns True.
-                For i = 0 To iMaxUBound
+                For i = 0 To iMinUBound
                     iOldVer = 0
                     iNewVer = 0
 
