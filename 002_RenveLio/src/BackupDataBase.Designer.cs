@@ -1,15 +1,9 @@
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System;
 using System.ComponentModel;
 using System.Diagnostics;
-using System.Runtime.CompilerServices;
 using System.ServiceProcess;
-using System.Threading;
-using System.Timers;
 
 namespace RenveLio {
-    [DesignerGenerated()]
     public partial class BackupDataBase : ServiceBase {
         //ServiceBase 重写以清理组件列表。
         [DebuggerNonUserCode()]
@@ -43,6 +37,7 @@ namespace RenveLio {
             //TimerTasks
             //
             TimerTasks.Interval = 1000;
+            TimerTasks.Elapsed += new System.Timers.ElapsedEventHandler(TimerTasks_Elapsed);
             //
             //BackupDataBase
             //
@@ -50,27 +45,8 @@ namespace RenveLio {
             ((System.ComponentModel.ISupportInitialize)TimerTasks).EndInit();
         }
 
-        internal virtual System.Timers.Timer TimerTasks {
-            get {
-                return _TimerTasks;
-            }
-            [MethodImpl(MethodImplOptions.Synchronized)]
-            set {
-                System.Timers.ElapsedEventHandler TimerTasks_ElapsedEventHandler = new System.Timers.ElapsedEventHandler(TimerTasks_Elapsed);
-                if (_TimerTasks != null) {
-                    _TimerTasks.Elapsed -= TimerTasks_ElapsedEventHandler;
-                }
-
-                _TimerTasks = value;
-                if (_TimerTasks != null) {
-                    _TimerTasks.Elapsed += TimerTasks_ElapsedEventHandler;
-                }
-            }
-        }
-
         private System.ComponentModel.IContainer components;
 
-        [AccessedThroughProperty("TimerTasks")]
-        private System.Timers.Timer _TimerTasks;
+        internal System.Timers.Timer TimerTasks;
     }
 }

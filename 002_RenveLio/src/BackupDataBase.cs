@@ -4,7 +4,6 @@ using System.ServiceProcess;
 using System.Threading;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using MilaRa;
 using CyteLix;
 
 
@@ -83,11 +82,11 @@ namespace RenveLio
             try
             {
                 // An empty array gives -1 and the loop does not run.
-                int giMax = checked(poTaskFun.aTasks.Length - 1);
+                int iMax = poTaskFun.aTasks.Length - 1;
                 // Round-trips through a string so the fractional second is dropped and the
                 // comparison below works in whole seconds.
                 DateTime ldNow = Conversions.ToDate(DateAndTime.Now.ToString());
-                for (int i = 0; i <= giMax; i = checked(i + 1))
+                for (int i = 0; i <= iMax; i++)
                 {
                     if (Information.IsDate(poTaskFun.aTasks[i].ExecuteTime.sNextExecuteTime))
                     {

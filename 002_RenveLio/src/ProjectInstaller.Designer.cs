@@ -1,12 +1,9 @@
 using System.Configuration.Install;
 using System.ComponentModel;
-using System.Runtime.CompilerServices;
 using System.ServiceProcess;
-using Microsoft.VisualBasic.CompilerServices;
 using System.Diagnostics;
 
 namespace RenveLio {
-    [DesignerGenerated()]
     public partial class ProjectInstaller : Installer {
         
         //Installer 重写以清理组件列表
@@ -47,31 +44,9 @@ namespace RenveLio {
             //
             Installers.AddRange(new Installer[] { this.ServiceProcessInstaller1, this.ServiceInstaller1});
         }
-        internal virtual ServiceProcessInstaller ServiceProcessInstaller1 {
-            get {
-                return _ServiceProcessInstaller1;
-            }
-            [MethodImpl(MethodImplOptions.Synchronized)]
-            set {
-                _ServiceProcessInstaller1 = value;
-            }
-        }
-        internal virtual ServiceInstaller ServiceInstaller1 {
-            get {
-                return _ServiceInstaller1;
-            }
-            [MethodImpl(MethodImplOptions.Synchronized)]
-            set {
-                _ServiceInstaller1 = value;
-            }
-        }
-
         private System.ComponentModel.IContainer components;
 
-        [AccessedThroughProperty("ServiceProcessInstaller1")]
-        private ServiceProcessInstaller _ServiceProcessInstaller1;
-
-        [AccessedThroughProperty("ServiceInstaller1")]
-        private ServiceInstaller _ServiceInstaller1;
+        internal ServiceProcessInstaller ServiceProcessInstaller1;
+        internal ServiceInstaller ServiceInstaller1;
     }
 }

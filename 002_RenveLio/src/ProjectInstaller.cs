@@ -1,7 +1,5 @@
 using System.ComponentModel;
 using System.Configuration.Install;
-using System.ServiceProcess;
-using Microsoft.VisualBasic.CompilerServices;
 
 namespace RenveLio {
     
