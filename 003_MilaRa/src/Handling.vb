@@ -466,7 +466,6 @@ Public Class Handling
     '日期：2011-09-19
     '版本：1
     Public Function FileExist(ByVal sFile As String, Optional ByVal bShowException As Boolean = False) As Boolean
-        Dim bExist As Boolean = False
         Try
             ' A name containing any of * ? < > | or a double quote returns False before the file
             ' system is touched.
@@ -475,14 +474,12 @@ Public Class Handling
             End If
             sFile = FmtPath(sFile)
             If File.Exists(sFile) Then
-                bExist = True
                 Return True
             End If
         Catch ex As Exception
             Show(ex, MethodBase.GetCurrentMethod().Name, "检测文件是否存在时出错", "", bShowException, True)
-            bExist = False
         End Try
-        Return bExist
+        Return False
     End Function
 #End Region
 
