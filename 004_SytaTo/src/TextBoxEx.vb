@@ -142,15 +142,12 @@ Public Class TextBoxEx
         End Set
     End Property
 
-    ''' <summary>
-    ''' This holds a Qualanix_TextTrim value as an integer. The default 2 equals All.
-    ''' </summary>
-    Private iTrimFmt As Int32 = 2
+    Private iTrimFmt As Qualanix_TextTrim = Qualanix_TextTrim.All
     <Description("是否去掉左右空格")> _
     <DefaultValue(Qualanix_TextTrim.All)> _
     Public Property Qualanix_TrimFmt() As Qualanix_TextTrim
         Get
-            Return CType(iTrimFmt, Qualanix_TextTrim)
+            Return iTrimFmt
         End Get
         Set(ByVal Value As Qualanix_TextTrim)
             iTrimFmt = Value
