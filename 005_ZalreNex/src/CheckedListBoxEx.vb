@@ -179,15 +179,15 @@ Public Class CheckedListBoxEx
             If iMaxIndex < 0 Then Exit Try
 
             Select Case iType
-                Case Is = Qualanix_CheckType.CheckNot
+                Case Qualanix_CheckType.CheckNot
                     For iNow = 0 To iMaxIndex
                         Me.SetItemChecked(iNow, False)
                     Next
-                Case Is = Qualanix_CheckType.CheckAll
+                Case Qualanix_CheckType.CheckAll
                     For iNow = 0 To iMaxIndex
                         Me.SetItemChecked(iNow, True)
                     Next
-                Case Is = Qualanix_CheckType.CheckInvert
+                Case Qualanix_CheckType.CheckInvert
                     For iNow = 0 To iMaxIndex
                         If Me.GetItemChecked(iNow) = True Then
                             Me.SetItemChecked(iNow, False)
@@ -195,7 +195,7 @@ Public Class CheckedListBoxEx
                             Me.SetItemChecked(iNow, True)
                         End If
                     Next
-                Case Is = Qualanix_CheckType.CheckOdd
+                Case Qualanix_CheckType.CheckOdd
                     For iNow = 0 To iMaxIndex
                         sTemp = Me.Items(iNow).ToString
                         If IsNumeric(sTemp) Then
@@ -211,7 +211,7 @@ Public Class CheckedListBoxEx
                             Me.SetItemChecked(iNow, False)
                         End If
                     Next
-                Case Is = Qualanix_CheckType.CheckEven
+                Case Qualanix_CheckType.CheckEven
                     For iNow = 0 To iMaxIndex
                         sTemp = Me.Items(iNow).ToString
                         If IsNumeric(sTemp) Then
@@ -224,7 +224,7 @@ Public Class CheckedListBoxEx
                             Me.SetItemChecked(iNow, False)
                         End If
                     Next
-                Case Is = Qualanix_CheckType.CheckSkip
+                Case Qualanix_CheckType.CheckSkip
                     ' Item 0 keeps its current state and each later item is set to the opposite of
                     ' the one before it. If item 0 is checked, items 0, 2, 4 end up checked and 1,
                     ' 3, 5 unchecked.
