@@ -77,14 +77,14 @@ Public Class ListBoxEx
         End Set
     End Property
 
-    <System.ComponentModel.DefaultValue(";")> _
+    <System.ComponentModel.DefaultValue(psLotAddItemsSeparator)> _
     <System.ComponentModel.Description("项目值分隔符")> _
     Property Qualanix_ItemSeparator() As String
         Get
             ' An empty or Nothing value is replaced in the field itself, so Qualanix_ItemValues
             ' also joins with ";" once this getter has run.
             If String.IsNullOrEmpty(Me.sItemSeparator) Then
-                Me.sItemSeparator = ";"
+                Me.sItemSeparator = psLotAddItemsSeparator
             End If
             Return Me.sItemSeparator
         End Get
@@ -191,14 +191,14 @@ Public Class ListBoxEx
 
     Private Sub M_Add_DateTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_Add_DateTime.Click
         Try
-            Dim frmType As New Frm_DateTime
-            frmType.ShowDialog()
+            Dim frmDateTime As New Frm_DateTime
+            frmDateTime.ShowDialog()
             ' Only a value IsDate accepts is added. Closing the dialog without such a value adds
             ' nothing.
-            If IsDate(frmType.psDateTime) Then
-                Me.Items.Add(frmType.psDateTime)
+            If IsDate(frmDateTime.psDateTime) Then
+                Me.Items.Add(frmDateTime.psDateTime)
             End If
-            frmType.Dispose()
+            frmDateTime.Dispose()
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "添加日期时间时出错", "", True, True)
         End Try
@@ -206,22 +206,22 @@ Public Class ListBoxEx
 
     Private Sub M_Add_File_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_Add_File.Click
         Try
-            Dim fldIDlg As OpenFileDialog = New OpenFileDialog
+            Dim ofdFile As OpenFileDialog = New OpenFileDialog
             Dim sFilePath As String = ""
-            fldIDlg.Title = "请选择文件"
-            fldIDlg.Filter = "所有文件 (*.*)|*.*"
-            fldIDlg.FilterIndex = 1
+            ofdFile.Title = "请选择文件"
+            ofdFile.Filter = "所有文件 (*.*)|*.*"
+            ofdFile.FilterIndex = 1
             ' Restores the process's current directory after the dialog closes, so browsing does
             ' not change it.
-            fldIDlg.RestoreDirectory = True
-            fldIDlg.FileName = ""
-            If fldIDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                sFilePath = fldIDlg.FileName
+            ofdFile.RestoreDirectory = True
+            ofdFile.FileName = ""
+            If ofdFile.ShowDialog = Windows.Forms.DialogResult.OK Then
+                sFilePath = ofdFile.FileName
                 If Not String.IsNullOrEmpty(sFilePath) Then
                     Me.Items.Add(sFilePath)
                 End If
             End If
-            fldIDlg.Dispose()
+            ofdFile.Dispose()
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "添加文件时出错", "", True, True)
         End Try
