@@ -4,7 +4,7 @@ Imports CyteLix
 Public Class Frm_ZalneRa
     Dim oForm As Frm_Tasks
     Dim bLogin As Boolean = False
-    Dim oTasksForms As TasksForms = New TasksForms("", TasksFun.Qualanix_E_TaskType.BackupFiles)
+    Dim oTasksForms As New TasksForms("", TasksFun.Qualanix_E_TaskType.BackupFiles)
 
     Private Sub Frm_ZalneRa_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
@@ -47,8 +47,7 @@ Public Class Frm_ZalneRa
             Me.oForm.TopLevel = False
             Me.oForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
             Me.tlpTaskForm.Controls.Add(Me.oForm, 0, 0)
-            ' Controls(0) is oForm, the only control put in tlpTaskForm.
-            Me.tlpTaskForm.Controls(0).Dock = Windows.Forms.DockStyle.Fill
+            Me.oForm.Dock = Windows.Forms.DockStyle.Fill
             ' Made visible once added: Mono raises its Shown here, and a list closed there then leaves this window.
             Me.oForm.Visible = True
         Catch ex As Exception
@@ -61,11 +60,11 @@ Public Class Frm_ZalneRa
                 Me.Close()
             End If
 
-            Dim bCreatedd As Boolean = True
+            Dim bCreated As Boolean = True
             ' Static keeps this initially-owned mutex, named after the form, held while the form
-            ' lives; a second running copy gets bCreatedd False and closes.
-            Static m As Mutex = New Mutex(True, Me.Name, bCreatedd)
-            If bCreatedd = True Then
+            ' lives; a second running copy gets bCreated False and closes.
+            Static m As Mutex = New Mutex(True, Me.Name, bCreated)
+            If bCreated = True Then
                 Me.bLogin = True
             Else
                 Me.Close()
