@@ -13,9 +13,6 @@ Public Class ComboBoxEx
 
     <System.ComponentModel.DefaultValue(Qualanix_TextTrim.All)> _
     Public Enum Qualanix_TextTrim
-        ''' <summary>
-        ''' The value is stored as an Integer in iTrimFmt, with 2 (All) as the default.
-        ''' </summary>
         LeftTrim = -1
         NotTrim = 0
         RightTrim = 1
@@ -153,7 +150,7 @@ Public Class ComboBoxEx
             iDataType = Value
         End Set
     End Property
-    Private iDataType As Qualanix_TextType = 0
+    Private iDataType As Qualanix_TextType = Qualanix_TextType.C_All
 
     <System.ComponentModel.DefaultValue(0), System.ComponentModel.Description("下拉列表框最小长度")> _
     Public Property Qualanix_MinLength() As Integer
@@ -209,7 +206,7 @@ Public Class ComboBoxEx
             iTrimFmt = Value
         End Set
     End Property
-    Private iTrimFmt As Integer = 2
+    Private iTrimFmt As Qualanix_TextTrim = Qualanix_TextTrim.All
 
     <System.ComponentModel.DefaultValue(False), System.ComponentModel.Description("是否接受按ESC键关闭父窗体")> _
     Public Property Qualanix_AcceptEsc() As Boolean
@@ -795,11 +792,9 @@ Public Class ComboBoxEx
     End Sub
 
     ''' <summary>
-    ''' iType is compared with the integer positions of Qualanix_TextType, so reordering or
-    ''' inserting enum members changes which types accept signs and decimal points. KeyPress passes
-    ''' Qualanix_DataType here only for N_N (16) through N_0 (29). A return of 0 drops the key.
+    ''' KeyPress passes Qualanix_DataType here only for N_N through N_0. A return of 0 drops the key.
     ''' </summary>
-    Private Function Text_NumberEx(ByVal iKeyAscii As Integer, Optional ByVal iType As Integer = 20) As Integer
+    Private Function Text_NumberEx(ByVal iKeyAscii As Integer, Optional ByVal iType As Qualanix_TextType = Qualanix_TextType.N_PI0) As Integer
         Try
             Dim iValue As Integer
             Dim sValue As String
@@ -821,10 +816,9 @@ Public Class ComboBoxEx
                     If sValue = "0" Then Text = ""
                     If sValue = "+0" Or sValue = "-0" Then iValue = 0
                 Case 43 ' +
-                    ' By declaration order 16, 17, 18, 19, 20, 25, 26, 27 and 28 are N_N, N_P, N_PI,
-                    ' N_P0, N_PI0, N_PMI0, N_PM, N_PMI and N_PM0.
                     Select Case iType
-                        Case 16, 17, 18, 19, 20, 25, 26, 27, 28 : iValue = iKeyAscii
+                        Case Qualanix_TextType.N_N, Qualanix_TextType.N_P, Qualanix_TextType.N_PI, Qualanix_TextType.N_P0, Qualanix_TextType.N_PI0,
+                            Qualanix_TextType.N_PMI0, Qualanix_TextType.N_PM, Qualanix_TextType.N_PMI, Qualanix_TextType.N_PM0 : iValue = iKeyAscii
                         Case Else : iValue = 0
                     End Select
                     ' A sign is accepted only as the first character. Any existing text rejects
@@ -833,20 +827,18 @@ Public Class ComboBoxEx
                         iValue = 0
                     End If
                 Case 45 ' -
-                    ' By declaration order 16 and 21 to 28 are N_N, N_M, N_MI, N_M0, N_MI0, N_PMI0,
-                    ' N_PM, N_PMI and N_PM0.
                     Select Case iType
-                        Case 16, 21, 22, 23, 24, 25, 26, 27, 28 : iValue = iKeyAscii
+                        Case Qualanix_TextType.N_N, Qualanix_TextType.N_M, Qualanix_TextType.N_MI, Qualanix_TextType.N_M0, Qualanix_TextType.N_MI0,
+                            Qualanix_TextType.N_PMI0, Qualanix_TextType.N_PM, Qualanix_TextType.N_PMI, Qualanix_TextType.N_PM0 : iValue = iKeyAscii
                         Case Else : iValue = 0
                     End Select
                     If sValue <> "" Then
                         iValue = 0
                     End If
                 Case 46 '.
-                    ' By declaration order 16, 17, 19, 21, 23, 26 and 28 are N_N, N_P, N_P0, N_M,
-                    ' N_M0, N_PM and N_PM0.
                     Select Case iType
-                        Case 16, 17, 19, 21, 23, 26, 28 : iValue = iKeyAscii
+                        Case Qualanix_TextType.N_N, Qualanix_TextType.N_P, Qualanix_TextType.N_P0, Qualanix_TextType.N_M,
+                            Qualanix_TextType.N_M0, Qualanix_TextType.N_PM, Qualanix_TextType.N_PM0 : iValue = iKeyAscii
                         Case Else : iValue = 0
                     End Select
                     ' A point needs a digit before it and may appear only once. The texts "", "+"
