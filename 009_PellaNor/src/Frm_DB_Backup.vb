@@ -3,7 +3,7 @@
 ''' </summary>
 Friend Class Frm_DB_Backup
 
-    Private Sub Frm_DatabaseBackup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_DB_Backup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call InitControls()
     End Sub
 
