@@ -99,25 +99,25 @@ Friend Class Frm_BackupDatabase
         Try
             Dim sDB_Driver As String = cboDB_Driver.Text
             Dim sDB_ServerName As String = txtDB_ServerName.Text
-            Dim iDB_ServerPort As String = Int32.Parse(txtDB_ServerPort.Text)
+            Dim sDB_ServerPort As String = Int32.Parse(txtDB_ServerPort.Text)
             Dim sDB_DatabaseName As String = txtDB_DatabaseName.Text
             Dim sDB_UID As String = txtDB_UID.Text
             Dim sDB_PWD As String = txtDB_PWD.Text
-            Dim iDB_ConnectionTimeout As String = txtDB_ConnectionTimeout.Text
+            Dim sDB_ConnectionTimeout As String = txtDB_ConnectionTimeout.Text
             ' VB converts the prefix string to Boolean: "1" (Windows) gives True and "0" (SQL
             ' Server) gives False.
             Dim bDB_NTAuthentication As Boolean = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
             Dim sConnectionString As String
             Dim sDisplayVersion As String = ""
-            Dim olDB As New PellaNor.MsSQL("db.config", False, False, False, "SqlClient;SqlLocalDB;SqlExpress;OleDb;Odbc;Access")
+            Dim oDB As New PellaNor.MsSQL("db.config", False, False, False, "SqlClient;SqlLocalDB;SqlExpress;OleDb;Odbc;Access")
             Dim bIsOK As Boolean
-            sConnectionString = olDB.GetConnectionString(sDB_Driver, _
+            sConnectionString = oDB.GetConnectionString(sDB_Driver, _
                   sDB_ServerName, _
-                  iDB_ServerPort, _
+                  sDB_ServerPort, _
                   sDB_DatabaseName, _
                   sDB_UID, _
                   sDB_PWD, _
-                  iDB_ConnectionTimeout, _
+                  sDB_ConnectionTimeout, _
                   bDB_NTAuthentication)
 
             ' Upper-casing both sides lets "ODBC" from the list match regardless of case.

@@ -338,10 +338,10 @@ Friend Class Frm_BackupFiles
                     Me.txtSrcMappedPath.Focus()
                     Return False
                 End If
-                Dim src_dt As IO.DriveType = poTaskFun.gen.GetDriveType(Me.cboSrcMappedDrive.Text, True)
+                Dim iSrcDriveType As IO.DriveType = poTaskFun.gen.GetDriveType(Me.cboSrcMappedDrive.Text, True)
                 ' The drive letter is accepted only if it is free (Unknown) or already a network
                 ' drive. A fixed, removable or optical drive on that letter counts as occupied.
-                If src_dt <> IO.DriveType.Network And src_dt <> IO.DriveType.Unknown Then
+                If iSrcDriveType <> IO.DriveType.Network And iSrcDriveType <> IO.DriveType.Unknown Then
                     MessageBox.Show("【" & Me.Text & "】备份源设置中的[映射盘符]已被占用", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Me.cboSrcMappedDrive.Focus()
                     Return False
@@ -373,8 +373,8 @@ Friend Class Frm_BackupFiles
                     Me.txtDstMappedPath.Focus()
                     Return False
                 End If
-                Dim dst_dt As IO.DriveType = poTaskFun.gen.GetDriveType(Me.cboDstMappedDrive.Text, True)
-                If dst_dt <> IO.DriveType.Network And dst_dt <> IO.DriveType.Unknown Then
+                Dim iDstDriveType As IO.DriveType = poTaskFun.gen.GetDriveType(Me.cboDstMappedDrive.Text, True)
+                If iDstDriveType <> IO.DriveType.Network And iDstDriveType <> IO.DriveType.Unknown Then
                     MessageBox.Show("【" & Me.Text & "】备份目的设置中的[映射盘符]已被占用", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Me.cboDstMappedDrive.Focus()
                     Return False

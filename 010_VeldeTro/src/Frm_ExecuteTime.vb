@@ -26,14 +26,14 @@ Friend Class Frm_ExecuteTime
     Private Sub InitControls()
         '初始化控件
         Try
-            Dim current_year As Integer = Now.Year
-            Dim end_year As Integer = current_year + 9
-            Dim year As Integer
+            Dim iCurrentYear As Integer = Now.Year
+            Dim iEndYear As Integer = iCurrentYear + 9
+            Dim iYear As Integer
             ' Rebuilds the designer items at run time; years run from the current year through the
             ' nine that follow, e.g. 2025 gives 2025 to 2034.
             chklistYears.Items.Clear()
-            For year = current_year To end_year
-                chklistYears.Items.Add(year.ToString(), False)
+            For iYear = iCurrentYear To iEndYear
+                chklistYears.Items.Add(iYear.ToString(), False)
             Next
             chklistMonths.Items.Clear()
             For i As Integer = 1 To 12

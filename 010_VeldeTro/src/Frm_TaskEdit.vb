@@ -1,7 +1,4 @@
 Imports CyteLix.TasksFun
-Imports QualanixClass.ClsMilaRa
-Imports QualanixClass.ClsQualanixSQLServer.ClsQualanixIDataReader
-Imports QualanixClass.ClsQualanixSQLServer.ClsQualanixOther
 
 Friend Class Frm_TaskEdit
 
@@ -11,7 +8,7 @@ Friend Class Frm_TaskEdit
     ''' <summary>
     ''' Replaced in Load by the task loaded for psTaskCode.
     ''' </summary>
-    Private poTaskInfo As Qualanix_S_TaskInformation = New Qualanix_S_TaskInformation
+    Private poTaskInfo As New Qualanix_S_TaskInformation
 
     Dim oFrm_BackupFiles As New Frm_BackupFiles
     Dim oFrm_BackupDatabase As New Frm_BackupDatabase
@@ -169,7 +166,7 @@ Friend Class Frm_TaskEdit
 
                 ' A new structure is filled rather than poTaskInfo, so only the fields set below
                 ' carry the edited values.
-                Dim tTaskInfo As Qualanix_S_TaskInformation = New Qualanix_S_TaskInformation
+                Dim tTaskInfo As New Qualanix_S_TaskInformation
                 Select Case poTaskFun.piTaskType
                     Case Qualanix_E_TaskType.BackupFiles
                         tTaskInfo.bfTask = oFrm_BackupFiles.GetInformation

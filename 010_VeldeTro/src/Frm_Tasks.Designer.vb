@@ -25,7 +25,7 @@ Partial Class Frm_Tasks
     Me.components = New System.ComponentModel.Container
     Me.TimerTasks = New System.Windows.Forms.Timer(Me.components)
     Me.ssStatusBar = New System.Windows.Forms.StatusStrip
-    Me.tsslStauts = New System.Windows.Forms.ToolStripStatusLabel
+    Me.tsslStatus = New System.Windows.Forms.ToolStripStatusLabel
     Me.tsslPoweredBy = New System.Windows.Forms.ToolStripStatusLabel
     Me.tsslEmail = New System.Windows.Forms.ToolStripStatusLabel
     Me.tsslVersion = New System.Windows.Forms.ToolStripStatusLabel
@@ -64,20 +64,20 @@ Partial Class Frm_Tasks
     '
     'ssStatusBar
     '
-    Me.ssStatusBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslStauts, Me.tsslPoweredBy, Me.tsslEmail, Me.tsslVersion})
+    Me.ssStatusBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsslStatus, Me.tsslPoweredBy, Me.tsslEmail, Me.tsslVersion})
     Me.ssStatusBar.Location = New System.Drawing.Point(0, 437)
     Me.ssStatusBar.Name = "ssStatusBar"
     Me.ssStatusBar.Size = New System.Drawing.Size(704, 25)
     Me.ssStatusBar.TabIndex = 8
     Me.ssStatusBar.Text = "工具栏"
     '
-    'tsslStauts
+    'tsslStatus
     '
-    Me.tsslStauts.Name = "tsslStauts"
-    Me.tsslStauts.Size = New System.Drawing.Size(209, 20)
-    Me.tsslStauts.Spring = True
-    Me.tsslStauts.Text = "Hctc计划任务"
-    Me.tsslStauts.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+    Me.tsslStatus.Name = "tsslStatus"
+    Me.tsslStatus.Size = New System.Drawing.Size(209, 20)
+    Me.tsslStatus.Spring = True
+    Me.tsslStatus.Text = "Hctc计划任务"
+    Me.tsslStatus.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
     '
     'tsslPoweredBy
     '
@@ -375,7 +375,7 @@ Partial Class Frm_Tasks
   End Sub
   Friend WithEvents TimerTasks As System.Windows.Forms.Timer
   Friend WithEvents ssStatusBar As System.Windows.Forms.StatusStrip
-  Friend WithEvents tsslStauts As System.Windows.Forms.ToolStripStatusLabel
+  Friend WithEvents tsslStatus As System.Windows.Forms.ToolStripStatusLabel
   Friend WithEvents tsslPoweredBy As System.Windows.Forms.ToolStripStatusLabel
   Friend WithEvents tsslEmail As System.Windows.Forms.ToolStripStatusLabel
   Friend WithEvents tsslVersion As System.Windows.Forms.ToolStripStatusLabel

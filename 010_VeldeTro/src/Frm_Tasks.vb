@@ -300,7 +300,7 @@ Public Class Frm_Tasks
       Me.lvTask.Columns.Add("Status", "运行状态", 80, HorizontalAlignment.Center, 0)
       Me.lvTask.Columns.Add("Descript", "任务描述", 225, HorizontalAlignment.Center, 0)
 
-      Me.tsslStauts.Text = psTitle
+      Me.tsslStatus.Text = psTitle
       Me.tsslVersion.Text = String.Format("Version: {0}", My.Application.Info.Version.ToString)
 
       '根据运行方式设置当前进入系统时的单选框及是否启动定时器
