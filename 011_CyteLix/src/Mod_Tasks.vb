@@ -135,22 +135,21 @@ Public Module Mod_Tasks
 
     Public Function CreateXML(ByVal sXmlFile As String, ByVal sContents As String, Optional ByVal bCover As Boolean = False, Optional ByVal bShowException As Boolean = False) As Boolean
         Try
-            Dim bTrue As Boolean = True
+            Dim bWrite As Boolean = True
             ' Only this function resolves the path. The other XML routines use sXmlFile exactly as
             ' given.
             sXmlFile = FmtPathOfXmlFile(sXmlFile, False)
             ' With bCover False an existing file is left untouched, yet the function still returns
             ' True.
-            If File.Exists(sXmlFile) And Not bCover Then bTrue = False
-            If bTrue Then
-                Dim str As StreamWriter
-                str = New StreamWriter(sXmlFile, False, System.Text.Encoding.UTF8)
+            If File.Exists(sXmlFile) And Not bCover Then bWrite = False
+            If bWrite Then
+                Dim sw As New StreamWriter(sXmlFile, False, System.Text.Encoding.UTF8)
                 ' The declaration is always written, so sContents must not carry its own.
                 ' Encoding.UTF8 also emits a byte order mark.
-                str.WriteLine("<?xml version=""1.0"" encoding=""utf-8"" ?>")
-                str.WriteLine(sContents)
-                str.Flush()
-                str.Close()
+                sw.WriteLine("<?xml version=""1.0"" encoding=""utf-8"" ?>")
+                sw.WriteLine(sContents)
+                sw.Flush()
+                sw.Close()
             End If
             CreateXML = True
         Catch ex As Exception
@@ -162,19 +161,19 @@ Public Module Mod_Tasks
     Public Function RemoveXmlElement(ByVal sXmlFile As String, ByVal sXPath As String, Optional ByVal sPartValue As String = "all", Optional ByVal bShowException As Boolean = False) As Boolean
         Try
             If File.Exists(sXmlFile) Then
-                Dim XD As New XmlDocument()
-                XD.XmlResolver = Nothing
-                XD.Load(sXmlFile)
-                Dim nodelist As XmlNodeList = XD.SelectNodes(sXPath)
-                Dim xnode As XmlNode
+                Dim oXml As New XmlDocument()
+                oXml.XmlResolver = Nothing
+                oXml.Load(sXmlFile)
+                Dim oNodes As XmlNodeList = oXml.SelectNodes(sXPath)
+                Dim oNode As XmlNode
                 ' Every match is removed unless sPartValue is "first" in any letter case. No
                 ' matches still saves the file and returns True.
                 ' The matches are copied first: removing a node invalidates the live list.
-                For Each xnode In nodelist.Cast(Of XmlNode).ToArray
-                    xnode.ParentNode.RemoveChild(xnode)
+                For Each oNode In oNodes.Cast(Of XmlNode).ToArray
+                    oNode.ParentNode.RemoveChild(oNode)
                     If sPartValue.ToLower = "first" Then Exit For
                 Next
-                XD.Save(sXmlFile)
+                oXml.Save(sXmlFile)
                 RemoveXmlElement = True
             Else
                 Exit Function
@@ -195,7 +194,7 @@ Public Module Mod_Tasks
             Dim oNd As XmlNode = oXml.SelectSingleNode(sXPath)
             If oNd Is Nothing Then Return sDefaultValue
             ' InnerText joins the text of all descendants.
-            Return oNd.InnerText.ToString
+            Return oNd.InnerText
         Catch ex As Exception
             poEx.Show(ex, Reflection.MethodBase.GetCurrentMethod.Name, "读取XML文件中指定节点的值时出错", "", bShowException, True)
             Return sDefaultValue

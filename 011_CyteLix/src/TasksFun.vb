@@ -495,7 +495,7 @@ Public Class TasksFun
 
     '复制文件夹
     Public Function CopyDir(ByVal iIndex As Integer, ByVal sSrcDir As String, ByVal sDstDir As String) As Boolean
-        Dim subfile As System.IO.FileInfo, subdir As System.IO.DirectoryInfo
+        Dim oSubFile As System.IO.FileInfo, oSubDir As System.IO.DirectoryInfo
         Dim sThisFileExtension As String, sConKeyDoc As String
         Dim bContinueCopy As Boolean
         Dim iMax As Integer, i As Integer
@@ -508,7 +508,7 @@ Public Class TasksFun
                 Return False
             End If
 
-            Dim fileInfo As New System.IO.DirectoryInfo(sSrcDir)
+            Dim oSrcDir As New System.IO.DirectoryInfo(sSrcDir)
 
             If Not IO.Directory.Exists(sDstDir) Then
                 IO.Directory.CreateDirectory(sDstDir)
@@ -522,14 +522,14 @@ Public Class TasksFun
             End If
 
             bContinueCopy = True
-            For Each subfile In fileInfo.GetFiles()
+            For Each oSubFile In oSrcDir.GetFiles()
                 Try
                     bContinueCopy = True
                     If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.sNotBackupFileNameContainChars) Then
                         iMax = aTasks(iIndex).bfTask.aNotBackupFileNameContainChars.Length - 1
                         For i = 0 To iMax
                             If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.aNotBackupFileNameContainChars(i)) Then
-                                If subfile.Name.ToLower.IndexOf(aTasks(iIndex).bfTask.aNotBackupFileNameContainChars(i)) >= 0 Then
+                                If oSubFile.Name.ToLower.IndexOf(aTasks(iIndex).bfTask.aNotBackupFileNameContainChars(i)) >= 0 Then
                                     bContinueCopy = False
                                     Exit For
                                 End If
@@ -538,7 +538,7 @@ Public Class TasksFun
                         If Not bContinueCopy Then Continue For
                     End If
 
-                    sThisFileExtension = "|" & subfile.Extension.ToLower & "|"
+                    sThisFileExtension = "|" & oSubFile.Extension.ToLower & "|"
                     If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.sNotBackupExt) Then
                         If aTasks(iIndex).bfTask.sNotBackupExt.IndexOf(sThisFileExtension) >= 0 Then Continue For
                     End If
@@ -548,46 +548,46 @@ Public Class TasksFun
 
                     If IsNumeric(aTasks(iIndex).bfTask.sSizeLT) Then
                         iThisFileSize = CLng(Decimal.Parse(aTasks(iIndex).bfTask.sSizeLT) * 1024 * 1024)
-                        If subfile.Length < iThisFileSize Then Continue For
+                        If oSubFile.Length < iThisFileSize Then Continue For
                     End If
                     If IsNumeric(aTasks(iIndex).bfTask.sSizeGT) Then
                         iThisFileSize = CLng(Decimal.Parse(aTasks(iIndex).bfTask.sSizeGT) * 1024 * 1024)
-                        If subfile.Length > iThisFileSize Then Continue For
+                        If oSubFile.Length > iThisFileSize Then Continue For
                     End If
                     If IsDate(aTasks(iIndex).bfTask.sLMTimeLT) Then
-                        If DateDiff(DateInterval.Second, subfile.LastWriteTime, CDate(aTasks(iIndex).bfTask.sLMTimeLT)) > 0 Then Continue For
+                        If DateDiff(DateInterval.Second, oSubFile.LastWriteTime, CDate(aTasks(iIndex).bfTask.sLMTimeLT)) > 0 Then Continue For
                     End If
                     If IsDate(aTasks(iIndex).bfTask.sLMTimeGT) Then
-                        If DateDiff(DateInterval.Second, subfile.LastWriteTime, CDate(aTasks(iIndex).bfTask.sLMTimeGT)) < 0 Then Continue For
+                        If DateDiff(DateInterval.Second, oSubFile.LastWriteTime, CDate(aTasks(iIndex).bfTask.sLMTimeGT)) < 0 Then Continue For
                     End If
                     If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.sNotBackupDoc) Then
                         sConKeyDoc = ";" & aTasks(iIndex).bfTask.sNotBackupDoc & ";"
-                        If sConKeyDoc.IndexOf(";" & subfile.FullName.ToLower & ";") >= 0 Then Continue For
+                        If sConKeyDoc.IndexOf(";" & oSubFile.FullName.ToLower & ";") >= 0 Then Continue For
                     End If
 
                     If bContinueCopy Then
-                        If Not CopyFile(iIndex, subfile.FullName, sDstDir & "\" & subfile.Name, aTasks(iIndex).bfTask.sDstPath, aTasks(iIndex).bfTask.iBackupType) Then
+                        If Not CopyFile(iIndex, oSubFile.FullName, sDstDir & "\" & oSubFile.Name, aTasks(iIndex).bfTask.sDstPath, aTasks(iIndex).bfTask.iBackupType) Then
                             If (aExecuteStatus(iIndex) And Qualanix_E_ExecuteStatus.Abnormal) = 0 Then
                                 aExecuteStatus(iIndex) += Qualanix_E_ExecuteStatus.Abnormal
                             End If
-                            poEx.SaveEvent("[" & aTasks(iIndex).sCode & "]复制文件失败：" & subfile.FullName, "")
+                            poEx.SaveEvent("[" & aTasks(iIndex).sCode & "]复制文件失败：" & oSubFile.FullName, "")
                         End If
                     End If
                 Catch ex As Exception
                     If (aExecuteStatus(iIndex) And Qualanix_E_ExecuteStatus.Abnormal) = 0 Then
                         aExecuteStatus(iIndex) += Qualanix_E_ExecuteStatus.Abnormal
                     End If
-                    poEx.SaveEvent("[" & aTasks(iIndex).sCode & "]复制文件异常：" & subfile.FullName, ex.Message)
+                    poEx.SaveEvent("[" & aTasks(iIndex).sCode & "]复制文件异常：" & oSubFile.FullName, ex.Message)
                 End Try
             Next
 
-            For Each subdir In fileInfo.GetDirectories()
+            For Each oSubDir In oSrcDir.GetDirectories()
                 bContinueCopy = True
                 If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.sNotBackupFolderNameContainChars) Then
                     iMax = aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars.Length - 1
                     For i = 0 To iMax
                         If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars(i)) Then
-                            If subdir.Name.ToLower.IndexOf(aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars(i)) >= 0 Then
+                            If oSubDir.Name.ToLower.IndexOf(aTasks(iIndex).bfTask.aNotBackupFolderNameContainChars(i)) >= 0 Then
                                 bContinueCopy = False
                                 Exit For
                             End If
@@ -598,12 +598,12 @@ Public Class TasksFun
 
                 If Not String.IsNullOrEmpty(aTasks(iIndex).bfTask.sNotBackupDoc) Then
                     sConKeyDoc = ";" & aTasks(iIndex).bfTask.sNotBackupDoc & ";"
-                    If sConKeyDoc.IndexOf(";" & subdir.FullName.ToLower & ";") >= 0 Then Continue For
+                    If sConKeyDoc.IndexOf(";" & oSubDir.FullName.ToLower & ";") >= 0 Then Continue For
                 End If
 
                 If bContinueCopy Then
                     aTasks(iIndex).bfTask.iFolderCount += 1
-                    CopyDir(iIndex, subdir.FullName, sDstDir & "\" & subdir.Name)
+                    CopyDir(iIndex, oSubDir.FullName, sDstDir & "\" & oSubDir.Name)
                 End If
             Next
 
@@ -622,7 +622,7 @@ Public Class TasksFun
     '复制文件
     Public Function CopyFile(ByVal iIndex As Integer, ByVal sSrcFile As String, ByVal sDstFile As String, ByVal sDstRootPath As String, ByVal iBackupType As Qualanix_E_BackupFilesType) As Boolean
         Try
-            Dim subfile As System.IO.FileInfo
+            Dim oSrcFile As System.IO.FileInfo
             Dim sSrcFileLWT As String, iSrcFileLen As Int64
             If String.IsNullOrEmpty(sSrcFile) Or String.IsNullOrEmpty(sDstFile) Then Return False
 
@@ -677,9 +677,9 @@ Public Class TasksFun
                 aTasks(iIndex).bfTask.iFolderCount_Create += 1
             End If
 
-            subfile = New System.IO.FileInfo(sSrcFile)
-            sSrcFileLWT = subfile.LastWriteTime.ToString()
-            iSrcFileLen = subfile.Length
+            oSrcFile = New System.IO.FileInfo(sSrcFile)
+            sSrcFileLWT = oSrcFile.LastWriteTime.ToString()
+            iSrcFileLen = oSrcFile.Length
             aTasks(iIndex).bfTask.iFileCount += 1
             aTasks(iIndex).bfTask.iFileSize += iSrcFileLen
 
@@ -709,9 +709,9 @@ Public Class TasksFun
 
                 Case Qualanix_E_BackupFilesType.Defferential_Modify
                     If System.IO.File.Exists(sDstFile) Then
-                        Dim dstfile As New System.IO.FileInfo(sDstFile)
-                        Dim sDstFileLWT As String = dstfile.LastWriteTime.ToString()
-                        Dim iDstFileLen As Int64 = dstfile.Length
+                        Dim oDstFile As New System.IO.FileInfo(sDstFile)
+                        Dim sDstFileLWT As String = oDstFile.LastWriteTime.ToString()
+                        Dim iDstFileLen As Int64 = oDstFile.Length
 
                         If Not sSrcFileLWT = sDstFileLWT Or Not iSrcFileLen = iDstFileLen Then
                             System.IO.File.Copy(sSrcFile, sDstFile, True)
@@ -952,8 +952,8 @@ Public Class TasksFun
                 poEx.SaveEvent("[" & aTasks(iIndex).sCode & "]任务启动", "")
                 aExecuteStatus(iIndex) = 0
 
-                Dim pMsSQL As New PellaNor.MsSQL("db.config", False, False, False, "SqlClient;SqlLocalDB;SqlExpress;OleDb;Odbc;Access")
-                Dim sConnStr As String = pMsSQL.GetConnectionString(
+                Dim oMsSQL As New PellaNor.MsSQL("db.config", False, False, False, "SqlClient;SqlLocalDB;SqlExpress;OleDb;Odbc;Access")
+                Dim sConnStr As String = oMsSQL.GetConnectionString(
                     aTasks(iIndex).bdTask.sDB_Driver,
                     aTasks(iIndex).bdTask.sDB_ServerName,
                     aTasks(iIndex).bdTask.iDB_ServerPort,
@@ -964,15 +964,15 @@ Public Class TasksFun
                     aTasks(iIndex).bdTask.sDB_NTAuthentication
                 )
 
-                Dim sSqlCon As SqlClient.SqlConnection
-                Dim oleDBCon As OleDbConnection
-                Dim odbcCon As OdbcConnection
+                Dim oSqlCon As SqlClient.SqlConnection
+                Dim oOleDbCon As OleDbConnection
+                Dim oOdbcCon As OdbcConnection
                 Select Case aTasks(iIndex).bdTask.sDB_Driver.ToUpper
                     Case Qualanix_S_DatabaseDrive.sSqlClient.ToUpper, Qualanix_S_DatabaseDrive.sSqlLocalDB.ToUpper, Qualanix_S_DatabaseDrive.sSqlExpress.ToUpper
-                        sSqlCon = New SqlConnection()
-                        sSqlCon.ConnectionString = sConnStr
-                        sSqlCon.Open()
-                        If Not pMsSQL.DataBaseBackup(sSqlCon,
+                        oSqlCon = New SqlConnection()
+                        oSqlCon.ConnectionString = sConnStr
+                        oSqlCon.Open()
+                        If Not oMsSQL.DataBaseBackup(oSqlCon,
                                                      aTasks(iIndex).bdTask.sDB_DatabaseName,
                                                      aTasks(iIndex).bdTask.sBak_BackupPath,
                                                      aTasks(iIndex).bdTask.sBak_BackupName,
@@ -989,13 +989,13 @@ Public Class TasksFun
                                 aExecuteStatus(iIndex) += Qualanix_E_ExecuteStatus.Abnormal
                             End If
                         End If
-                        sSqlCon.Close()
+                        oSqlCon.Close()
 
                     Case Qualanix_S_DatabaseDrive.sOleDb.ToUpper, Qualanix_S_DatabaseDrive.sAccess.ToUpper
-                        oleDBCon = New OleDbConnection()
-                        oleDBCon.ConnectionString = sConnStr
-                        oleDBCon.Open()
-                        If Not pMsSQL.DataBaseBackup(oleDBCon,
+                        oOleDbCon = New OleDbConnection()
+                        oOleDbCon.ConnectionString = sConnStr
+                        oOleDbCon.Open()
+                        If Not oMsSQL.DataBaseBackup(oOleDbCon,
                                                      aTasks(iIndex).bdTask.sDB_DatabaseName,
                                                      aTasks(iIndex).bdTask.sBak_BackupPath,
                                                      aTasks(iIndex).bdTask.sBak_BackupName,
@@ -1012,13 +1012,13 @@ Public Class TasksFun
                                 aExecuteStatus(iIndex) += Qualanix_E_ExecuteStatus.Abnormal
                             End If
                         End If
-                        oleDBCon.Close()
+                        oOleDbCon.Close()
 
                     Case Qualanix_S_DatabaseDrive.sODBC.ToUpper
-                        odbcCon = New OdbcConnection()
-                        odbcCon.ConnectionString = sConnStr
-                        odbcCon.Open()
-                        If Not pMsSQL.DataBaseBackup(odbcCon,
+                        oOdbcCon = New OdbcConnection()
+                        oOdbcCon.ConnectionString = sConnStr
+                        oOdbcCon.Open()
+                        If Not oMsSQL.DataBaseBackup(oOdbcCon,
                                                      aTasks(iIndex).bdTask.sDB_DatabaseName,
                                                      aTasks(iIndex).bdTask.sBak_BackupPath,
                                                      aTasks(iIndex).bdTask.sBak_BackupName,
@@ -1035,7 +1035,7 @@ Public Class TasksFun
                                 aExecuteStatus(iIndex) += Qualanix_E_ExecuteStatus.Abnormal
                             End If
                         End If
-                        odbcCon.Close()
+                        oOdbcCon.Close()
 
                 End Select
             Catch ex As Exception
@@ -1278,10 +1278,10 @@ Public Class TasksFun
             If IsNumeric(sThisValue) Then iThisValue = Integer.Parse(sThisValue)
 
             Select Case iThisValue
-                Case 1
+                Case Qualanix_E_RunMode.RunAsService
                     Return Qualanix_E_RunMode.RunAsService
 
-                Case 2
+                Case Qualanix_E_RunMode.RunAsForm
                     Return Qualanix_E_RunMode.RunAsForm
 
                 Case Else
