@@ -62,7 +62,7 @@ Friend Class Frm_BackupDatabase
         ' The authentication items start with "0. " and "1. ". Only "0", SQL Server
         ' authentication, keeps the user name and password editable. Windows authentication clears
         ' and disables them.
-        If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False) = "0" Then
+        If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(Qualanix_csComboBoxSeparator, Qualanix_Position.Left, "", Qualanix_Position.Left, "", False) = "0" Then
             txtDB_UID.Enabled = True
             txtDB_PWD.Enabled = True
         Else
@@ -72,7 +72,7 @@ Friend Class Frm_BackupDatabase
             txtDB_PWD.Enabled = False
         End If
     End Sub
-    Private Sub cboMappedDrive_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboBak_MappedDrive.SelectedIndexChanged
+    Private Sub cboBak_MappedDrive_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboBak_MappedDrive.SelectedIndexChanged
         ' The blank first item means no mapping. The share fields are then emptied as well as
         ' disabled, so GetInformation returns empty values for them.
         If cboBak_MappedDrive.Text = "" Then
@@ -106,7 +106,7 @@ Friend Class Frm_BackupDatabase
             Dim sDB_ConnectionTimeout As String = txtDB_ConnectionTimeout.Text
             ' VB converts the prefix string to Boolean: "1" (Windows) gives True and "0" (SQL
             ' Server) gives False.
-            Dim bDB_NTAuthentication As Boolean = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
+            Dim bDB_NTAuthentication As Boolean = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(Qualanix_csComboBoxSeparator, Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
             Dim sConnectionString As String
             Dim sDisplayVersion As String = ""
             Dim oDB As New PellaNor.MsSQL("db.config", False, False, False, "SqlClient;SqlLocalDB;SqlExpress;OleDb;Odbc;Access")
@@ -176,8 +176,8 @@ Friend Class Frm_BackupDatabase
             cboBak_MappedDrive.Items.Add("")
             ' Chr(90) is "Z" and Chr(65) is "A", so the letters are listed Z: down to A: after the
             ' blank entry.
-            For Li As Int32 = 90 To 65 Step -1
-                cboBak_MappedDrive.Items.Add(Chr(Li) & ":")
+            For i As Int32 = 90 To 65 Step -1
+                cboBak_MappedDrive.Items.Add(Chr(i) & ":")
             Next
             cboBak_MappedDrive.Text = cboBak_MappedDrive.Items.Item(0)
         Catch ex As Exception
@@ -205,7 +205,7 @@ Friend Class Frm_BackupDatabase
                 Return False
             End If
             ' A user name and password are required only for SQL Server authentication.
-            If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False) = "0" Then
+            If cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(Qualanix_csComboBoxSeparator, Qualanix_Position.Left, "", Qualanix_Position.Left, "", False) = "0" Then
                 If String.IsNullOrEmpty(txtDB_UID.Text) Then
                     MessageBox.Show("【" & Text & "】数据库连接设置中的[用户名]不能为空", psTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     txtDB_UID.Focus()
@@ -277,7 +277,7 @@ Friend Class Frm_BackupDatabase
                 .sDesc = txtTaskDesc.Text
                 .bCompleteShutdown = chkCompleteShutdown.Checked
                 .sDB_Driver = cboDB_Driver.Text
-                .sDB_NTAuthentication = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(". ", Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
+                .sDB_NTAuthentication = cboDB_NTAuthentication.Qualanix_GetSeparatorStringValue(Qualanix_csComboBoxSeparator, Qualanix_Position.Left, "", Qualanix_Position.Left, "", False)
                 .sDB_ServerName = txtDB_ServerName.Text
                 .iDB_ServerPort = Int32.Parse(txtDB_ServerPort.Text)
                 .sDB_UID = txtDB_UID.Text

@@ -247,7 +247,7 @@ Friend Class Frm_BackupFiles
         '==创建时间:2011年02月20日
         '***************************************************************
         Try
-            ' Folder mode validates the paths as file names, and File mode as file paths.
+            ' Folder mode validates the paths as folder paths, and File mode as file paths.
             If Me.rbtnDataTypeFolder.Checked = True Then
                 Me.txtSrcPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
                 Me.txtDstPath.Qualanix_DataType = SytaTo.TextBoxEx.Qualanix_TextType.O_Folder
@@ -417,7 +417,7 @@ Friend Class Frm_BackupFiles
             ' in InitControls must keep the "<number>. label" form. An item "2. xxx" yields 2. If
             ' the text has no such number, Integer.Parse throws and the catch below returns a
             ' partly filled task.
-            oTask.iBackupType = Integer.Parse(Me.cboBackupType.Qualanix_GetSeparatorStringValue(". ", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", False))
+            oTask.iBackupType = Integer.Parse(Me.cboBackupType.Qualanix_GetSeparatorStringValue(BrameTro.ComboBoxEx.Qualanix_csComboBoxSeparator, BrameTro.ComboBoxEx.Qualanix_Position.Left, "", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", False))
             If Me.rbtnDataTypeFolder.Checked = True Then
                 oTask.iDataType = TasksFun.Qualanix_E_BackupFilesDataType.Folder
             Else

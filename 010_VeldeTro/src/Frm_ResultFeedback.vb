@@ -181,7 +181,7 @@ Friend Class Frm_ResultFeedback
             ' Stores the part of the item text before ". ", so "1. 启用" gives "1". SetInformation
             ' matches it back with Qualanix_SelectCondition.Left, so the "1"/"0" prefixes in InitControls
             ' must stay.
-            oStructure.sEnableSSL = cboEnableSSL.Qualanix_GetSeparatorStringValue(". ", BrameTro.ComboBoxEx.Qualanix_Position.Left, "", BrameTro.ComboBoxEx.Qualanix_Position.Front, "", False)
+            oStructure.sEnableSSL = cboEnableSSL.Qualanix_GetSeparatorStringValue(BrameTro.ComboBoxEx.Qualanix_csComboBoxSeparator, BrameTro.ComboBoxEx.Qualanix_Position.Left, "", BrameTro.ComboBoxEx.Qualanix_Position.Front, "", False)
             oStructure.sMsgSvrUrl = txtMsgSvrUrl.Text
             ' The item text itself is stored, and SetInformation selects it back with Qualanix_SelectCondition.Equal.
             oStructure.sMsgMethod = cboMsgMethod.Text
