@@ -766,7 +766,7 @@ Public Class TextBoxEx
     ''' selection. A result of 0 rejects the key. If an exception is caught, the function also
     ''' returns 0, so the key is dropped.
     ''' </summary>
-    Private Function Text_NumberEx(ByVal iKeyAscii As Int32, Optional ByVal iType As Int32 = Qualanix_TextType.N_PI0) As Int32
+    Private Function Text_NumberEx(ByVal iKeyAscii As Int32, Optional ByVal iType As Qualanix_TextType = Qualanix_TextType.N_PI0) As Int32
         Try
             Dim lngChar As Int32 = iKeyAscii
             Dim strText As String = Me.Text.Trim
