@@ -229,16 +229,16 @@ Public Class ListBoxEx
 
     Private Sub M_Add_Folder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles M_Add_Folder.Click
         Try
-            Dim fldIDlg As FolderBrowserDialog = New FolderBrowserDialog
+            Dim fbdFolder As FolderBrowserDialog = New FolderBrowserDialog
             Dim sAssignedFolder As String = ""
-            fldIDlg.Description = "请选择文件夹"
-            If fldIDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                sAssignedFolder = fldIDlg.SelectedPath
+            fbdFolder.Description = "请选择文件夹"
+            If fbdFolder.ShowDialog = Windows.Forms.DialogResult.OK Then
+                sAssignedFolder = fbdFolder.SelectedPath
                 If Not String.IsNullOrEmpty(sAssignedFolder) Then
                     Me.Items.Add(sAssignedFolder)
                 End If
             End If
-            fldIDlg.Dispose()
+            fbdFolder.Dispose()
         Catch ex As Exception
             poEx.Show(ex, System.Reflection.MethodBase.GetCurrentMethod.Name, "添加文件夹时出错", "", True, True)
         End Try
